@@ -1,0 +1,54 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents メインToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents メイン音のみToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents サブToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents サブ音のみToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents とりあえずマイリストToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents アンケートに答えるToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 表示するビューToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MessageToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents IDNAMEToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TIMEToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CommandToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents IDToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PreToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents フォント設定ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents デフォルトに戻すToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 設定ダイアログToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 運営コマンドToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StopSubToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SwpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StopToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PlayToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents コメント表示位置ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 上のみToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 下のみToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 上下ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 裏流しToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 通常ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NGユーザーと追加ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents URLを開くToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BackgroundWorker6 As System.ComponentModel.BackgroundWorker
+    Friend WithEvents CheckBox10 As System.Windows.Forms.CheckBox
+    Friend WithEvents Button19 As System.Windows.Forms.Button
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents logsavecheck As System.Windows.Forms.CheckBox
+    Friend WithEvents ユーザーページを開くToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NAMEToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NumericUpDown1 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Button20 As System.Windows.Forms.Button
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Panel6 As System.Windows.Forms.Panel
+    Friend WithEvents Button21 As System.Windows.Forms.Button
+    Friend WithEvents BSPCOME As System.Windows.Forms.TextBox
+    Friend WithEvents BSPNAMETEXT As System.Windows.Forms.TextBox
+    Friend WithEvents BSPComboBox As System.Windows.Forms.ComboBox
+End Class
