@@ -247,7 +247,7 @@ Partial Public Class Form1
         ' vpos is in hundredths of a second, so 12345 becomes 123.45 before hhmmss formats it.
         vpos = hhmmss(vpos / 100)
         ' Invoke runs comeh on the form's thread and waits for it to finish.
-        Invoke(comeh, no, message, command, time, onlyname, id, prc, pre, vpos)
+        Invoke(comeh, no, message, command, time, onlyname, id, prc, pre, vpos, colorselect(id), view.kote)
     End Sub
     ''' <summary>
     ''' The trailing space is deliberate: after UTF-8 encoding, the last byte is overwritten with a

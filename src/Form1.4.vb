@@ -354,7 +354,7 @@ Partial Public Class Form1
         Next
     End Sub
     'NGーーーーーーーーーーーーーーーーーーーーーーーーーーーーーーーーーーーーーー
-    Private Sub このユーザの放送内コメントToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub このユーザの放送内コメントToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles このユーザの放送内コメントToolStripMenuItem.Click
         Dim index As Integer
         For Each item As DataGridViewRow In DataGridView1.SelectedRows
             index = item.Index

@@ -51,7 +51,7 @@ Partial Public Class Form1
             Using client As New TcpClient(MessageServerAddress, MessageServerPort)
 
                 Dim currenttime As Date = Date.Now
-                Dim pasttime As Long = (DateDiff(DateInterval.Second, open_time, nowtime) * 100) + nowtime.Millisecond
+                Dim pasttime As Long = (DateDiff(DateInterval.Second, CDate(open_time), nowtime) * 100) + nowtime.Millisecond
                 Using networkStream As NetworkStream = client.GetStream()
 
 
@@ -292,11 +292,11 @@ Partial Public Class Form1
         Return src
     End Function
 
-    Private Sub CheckBox6_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox6_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox6.CheckedChanged
         archeck = CheckBox6.Checked
     End Sub
 
-    Private Sub Button9_Click(sender As Object, e As EventArgs)
+    Private Sub Button9_Click(sender As Object, e As EventArgs) Handles Button9.Click
         On Error Resume Next
 
         If TextBox5.Text = "" Then
@@ -473,12 +473,12 @@ Partial Public Class Form1
         ' both sort column 0 ascending.
         Select Case conf.sortoder
             Case 0
-                DataGridView1.Sort(DataGridView1.Columns(0), ComponentModel.ListSortDirection.Ascending)
+                DataGridView1.Sort(DataGridView1.Columns(0), System.ComponentModel.ListSortDirection.Ascending)
             Case 1
-                DataGridView1.Sort(DataGridView1.Columns(0), ComponentModel.ListSortDirection.Ascending)
+                DataGridView1.Sort(DataGridView1.Columns(0), System.ComponentModel.ListSortDirection.Ascending)
 
             Case 2
-                DataGridView1.Sort(DataGridView1.Columns(0), ComponentModel.ListSortDirection.Descending)
+                DataGridView1.Sort(DataGridView1.Columns(0), System.ComponentModel.ListSortDirection.Descending)
         End Select
 
         CheckBox7.Checked = conf.topmostc

@@ -113,7 +113,7 @@ Partial Public Class Form1
     ''' Acts only on live watch pages. A co address goes through CotoLIVEID, and an lv address is
     ''' used as the ID directly.
     ''' </summary>
-    Private Sub WebBrowser1_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs)
+    Private Sub WebBrowser1_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser1.DocumentCompleted
         Dim URL As String = WebBrowser1.Document.Url.ToString
         If InStr(1, WebBrowser1.Document.Url.ToString, "http://live.nicovideo.jp/watch/", CompareMethod.Binary) = 1 Then
             Dim m As Match = Regex.Match(URL, "\b(?<co>co[0-9]+)\b")
@@ -300,7 +300,7 @@ Partial Public Class Form1
     ''' Bropath, and any launch error is swallowed. The three link fields are cleared afterwards, so
     ''' a second click opens nothing new.
     ''' </summary>
-    Private Sub AlertWindow1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AlertWindow1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AlertWindow1.Click
         If AlertWindow1.Title = "順番待ち人数" Then Exit Sub
         Try
             Shell(Bropath & " " & smcourl, vbNormalFocus)
@@ -473,7 +473,7 @@ Partial Public Class Form1
         rearltime.IsBackground = True
     End Sub
 
-    Private Sub CheckBox4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBox4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox4.CheckedChanged
         atname = CheckBox4.Checked
     End Sub
 

@@ -125,6 +125,11 @@ Partial Public Class Form8
     End Sub
     Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
     End Sub
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        If TextBox4.Text = "" Then Exit Sub
+        Form1.comepost(TextBox3.Text, TextBox4.Text, CheckBox3.Checked)
+        TextBox4.Text = ""
+    End Sub
     Private Sub 運営コメント欄ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 運営コメント欄ToolStripMenuItem.Click
         If 運営コメント欄ToolStripMenuItem.Checked Then
             運営コメント欄ToolStripMenuItem.Checked = False
