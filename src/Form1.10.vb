@@ -102,6 +102,7 @@ Partial Public Class Form1
                 Exit Sub
             End If
             getapi(LIVEID, cookies)
+            Label15.Visible = Not nusi
             Dim li As Liveinfo = info.getLiveInfo(LIVEID, cookies)
             If li Is Nothing Then
                 StatusBar1.Text = "放送に接続できませんでした"
@@ -331,6 +332,7 @@ Partial Public Class Form1
             Catch ex As Exception
             End Try
         End If
+        If CheckBox3.Checked And lestsecond = 120 Then enchou()
         If lestsoundCheck.Checked And mina = Val(lestsoundCombo.Text) And wavepath <> "" Then
             AxWindowsMediaPlayer1.URL = wavepath
             AxWindowsMediaPlayer1.Ctlcontrols.play()
@@ -347,5 +349,170 @@ Partial Public Class Form1
         AlertWindow1.Icon = AlertIcons.Information
         AlertWindow1.ShowCloseButton = True
         AlertWindow1.Show()
+    End Sub
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+        BackgroundWorker4_DoWork(Nothing, Nothing)
+    End Sub
+
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        If TopMost Then TopMost = False
+        コテハン管理.Show()
+    End Sub
+
+    '設定の表示----------------------------------------------------------------------
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+        GroupBox1.Visible = True
+        Form1_ResizeEnd(Nothing, Nothing)
+    End Sub
+
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+        GroupBox1.Visible = False
+        Form1_ResizeEnd(Nothing, Nothing)
+    End Sub
+
+    Private Sub Form1_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+        If Created And WindowState <> FormWindowState.Minimized Then Form1_ResizeEnd(sender, e)
+    End Sub
+
+    Private Sub CheckBox7_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox7.CheckedChanged
+        TopMost = CheckBox7.Checked
+    End Sub
+
+    Private Sub Panel1_MouseDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel1.MouseDoubleClick
+        ' Swaps places with the BSP panel beside it.
+        Dim x As Integer = Panel1.Location.X
+        Panel1.Location = New System.Drawing.Point(Panel6.Location.X, Panel1.Location.Y)
+        Panel6.Location = New System.Drawing.Point(x, Panel6.Location.Y)
+    End Sub
+
+    'プレビューとブラウザモード------------------------------------------------------
+    Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
+        If LIVEID = "" Then Exit Sub
+        Form8.AxShockwaveFlash1.LoadMovie(0, "http://live.nicovideo.jp/liveplayer.swf?v=" & LIVEID)
+        Form8.Text = Label16.Text & " " & "http://live.nicovideo.jp/watch/" & LIVEID
+        Form8.Show()
+        Form8.Activate()
+    End Sub
+
+    Private Sub Button12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button12.Click
+        If Button12.Text = "ブラウザモード" Then
+            If cookies.Count = 0 Then cookieget()
+            WebBrowser1.Visible = True
+            WebBrowser1.BringToFront()
+            Button15.BringToFront()
+            WebBrowser1.Navigate("http://live.nicovideo.jp/")
+            Button12.Text = "コメントモード"
+        Else
+            WebBrowser1.Visible = False
+            DataGridView1.BringToFront()
+            Button12.Text = "ブラウザモード"
+        End If
+    End Sub
+
+    '動画詳細------------------------------------------------------------------------
+    Private Sub DataGridView1_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellClick
+        If CheckBox9.Checked = False Or e.RowIndex < 0 Then Exit Sub
+        dougahanbetu(DataGridView1.Rows(e.RowIndex).Cells(1).Value)
+        If sm = "" Then Exit Sub
+        dougasyutoku = New Threading.Thread(AddressOf dougainfo)
+        dougasyutoku.IsBackground = True
+        dougasyutoku.Start(sm)
+    End Sub
+
+    Private Sub dougainfo(ByVal id As Object)
+        Try
+            Dim wc As New WebClient
+            Dim doc As New XmlDocument()
+            doc.LoadXml(New StreamReader(wc.OpenRead("http://ext.nicovideo.jp/api/getthumbinfo/" & CStr(id)), System.Text.Encoding.UTF8).ReadToEnd())
+            Dim res As XmlNode = doc("nicovideo_thumb_response")
+            Dim msg As String = ""
+            If res.Attributes("status").Value = "ok" Then
+                Dim thumb As XmlNode = res("thumb")
+                msg = thumb("title").InnerText & vbCrLf & "再生数:" & thumb("view_counter").InnerText & " 長さ:" & thumb("length").InnerText
+                PictureBox2.Load(thumb("thumbnail_url").InnerText)
+            End If
+            Invoke(popup, res.Attributes("status").Value, msg, "http://www.nicovideo.jp/watch/" & id)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    '放送主の道具--------------------------------------------------------------------
+    Private Sub Button13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button13.Click
+        If wavepath = "" Then Exit Sub
+        AxWindowsMediaPlayer1.URL = wavepath
+        AxWindowsMediaPlayer1.settings.volume = TrackBar1.Value
+        AxWindowsMediaPlayer1.Ctlcontrols.play()
+    End Sub
+
+    Private Sub lestsoundopen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lestsoundopen.Click
+        Dim ofd As New OpenFileDialog
+        ofd.Filter = "音声ファイル|*.wav;*.mp3"
+        If ofd.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            wavepath = ofd.FileName
+            lestsoundfilepath.Text = Path.GetFileName(wavepath)
+            AxWindowsMediaPlayer1.URL = wavepath
+        End If
+    End Sub
+
+    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
+        ankano = Val(TextBox4.Text)
+        Label13.Text = "ここに表示"
+        If CheckBox15.Checked And nusi = True Then
+            mastercoment(LIVEID, "", "安価番号は" & ankano & "です", cookies)
+        End If
+    End Sub
+
+    Private Sub anstart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles anstart.Click
+        If nusi = False Or que.Text = "" Then Exit Sub
+        Dim vote As String = "/vote start """ & que.Text & """"
+        For Each ans As TextBox In New TextBox() {ans1, ans2, ans3, ans4}
+            If ans.Text <> "" Then vote = vote & " """ & ans.Text & """"
+        Next
+        mastercoment(LIVEID, "", vote, cookies)
+    End Sub
+
+    Private Sub anresult_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles anresult.Click
+        If nusi = False Then Exit Sub
+        mastercoment(LIVEID, "", "/vote showresult", cookies)
+    End Sub
+
+    Private Sub anend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles anend.Click
+        If nusi = False Then Exit Sub
+        mastercoment(LIVEID, "", "/vote stop", cookies)
+    End Sub
+
+    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
+        If nusi = False Then Exit Sub
+        enchou()
+    End Sub
+
+    ''' <summary>
+    ''' Buys the free extension that getsalelist offers, then posts TextBox2 when it went through
+    ''' and TextBox3 when it did not.
+    ''' </summary>
+    Private Sub enchou()
+        Dim item As String = getenchocode(LIVEID)
+        Dim ok As Boolean = False
+        If item <> "" Then
+            Try
+                Dim post As Byte() = System.Text.Encoding.ASCII.GetBytes("v=" & LIVEID & "&item=" & item & "&token=" & token)
+                Dim req As HttpWebRequest = WebRequest.Create("http://watch.live.nicovideo.jp/api/usepoint")
+                req.CookieContainer = cookies
+                req.Method = "POST"
+                req.ContentType = "application/x-www-form-urlencoded"
+                req.ContentLength = post.Length
+                Using st As Stream = req.GetRequestStream()
+                    st.Write(post, 0, post.Length)
+                End Using
+                Dim doc As New XmlDocument()
+                Using res As HttpWebResponse = req.GetResponse(), sr As New StreamReader(res.GetResponseStream())
+                    doc.LoadXml(sr.ReadToEnd())
+                End Using
+                ok = doc("usepoint").Attributes("status").Value = "ok"
+            Catch ex As Exception
+            End Try
+        End If
+        If ok Then getapi(LIVEID, cookies)
+        mastercoment(LIVEID, "", If(ok, TextBox2.Text, TextBox3.Text), cookies)
     End Sub
 End Class

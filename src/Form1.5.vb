@@ -415,7 +415,7 @@ System.Text.Encoding.GetEncoding("UTF-8")
 
         ' The fields below are only updated on status ok. On any other status they keep their
         ' earlier values.
-        If element.Attributes.Item("status").Value = "ok" Then
+        If element.Attributes("status").Value = "ok" Then
             ThreadId = Integer.Parse(element("ms").Item("thread").InnerText)
             MessageServerPort = Integer.Parse(element("ms").Item("port").InnerText)
             MessageServerAddress = element("ms").Item("addr").InnerText
@@ -426,7 +426,7 @@ System.Text.Encoding.GetEncoding("UTF-8")
             title = element("stream").Item("title").InnerText
             zaseki = element("user").Item("room_seetno").InnerText
             seet = element("user").Item("room_label").InnerText
-            livestatus = element.Attributes.Item("status").Value
+            livestatus = element.Attributes("status").Value
             Label16.Text = "放送名：" + title
             maintitle = title
             If default_community <> "" Then
@@ -503,7 +503,7 @@ ehun:
 
         ' nusi is True only when this status call returns ok. Without that, token is not refreshed
         ' here.
-        If element.Attributes.Item("status").Value = "ok" Then
+        If element.Attributes("status").Value = "ok" Then
             Dim end_time As String = element("stream").Item("end_time").InnerText
             Dim start_time As String = element("stream").Item("start_time").InnerText
             token = element("stream").Item("token").InnerText

@@ -394,7 +394,7 @@ Partial Public Class Form1
             Dim bef As String
             ' If the status is not "ok", the count stays at "0".
             bef = "0"
-            If NodeSmile.Attributes.Item("status").Value = "ok" Then
+            If NodeSmile.Attributes("status").Value = "ok" Then
                 bef = NodeSmile.Item("thumb").Item("view_counter").InnerText
             End If
 
@@ -414,7 +414,7 @@ Partial Public Class Form1
             Dim aft As String = "0"
             xmlDoc.LoadXml(itemString2)
             NodeSmile = xmlDoc.Item("nicovideo_thumb_response")
-            If NodeSmile.Attributes.Item("status").Value = "ok" Then
+            If NodeSmile.Attributes("status").Value = "ok" Then
                 aft = NodeSmile.Item("thumb").Item("view_counter").InnerText
             End If
 

@@ -394,7 +394,7 @@ Partial Public Class Form1
                 xmldoc.XmlResolver = Nothing
                 xmldoc.LoadXml(content)
                 Dim objek As XmlNode = xmldoc.Item("waituser")
-                If (objek.Attributes.Item("status").Value = "ok") Then
+                If (objek.Attributes("status").Value = "ok") Then
                     Dim vv As String = objek.Item("count").InnerText
                     If vv = "0" Then
                         AlertWindow1.Message = "現在枠待ちはない模様です"
