@@ -69,6 +69,7 @@ Partial Public Class Form1
 
     '接続----------------------------------------------------------------------------
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        If cookies.Count = 0 Then cookieget()
         Dim m As Match = Regex.Match(TextBox1.Text, "\b(?<lv>lv[0-9]+)\b")
         If m.Success = False Then
             m = Regex.Match(TextBox1.Text, "\b(?<co>co[0-9]+)\b")
@@ -81,7 +82,6 @@ Partial Public Class Form1
             End If
         End If
         LIVEID = m.Groups(1).Value
-        If cookies.Count = 0 Then cookieget()
 
         ' The previous connection ends before the new one starts.
         Timer1.Enabled = False
@@ -165,7 +165,7 @@ Partial Public Class Form1
         v.kote = coteselect(v.id)
 
         ' "@name" names the commenter; a digit right after the mark is not a name.
-        If atname = True And kako = False Then
+        If atname = True Then
             Dim at As Integer = Math.Max(InStr(1, v.message, "@"), InStr(1, v.message, "＠"))
             Dim newname As String = Mid(v.message, at + 1)
             If at > 0 And newname <> "" And IsNumeric(Mid(newname, 1, 1)) = False Then
@@ -186,7 +186,7 @@ Partial Public Class Form1
             autogetname(v.id)
         End If
         ' The broadcaster's registered reply to this comment text.
-        If CheckBox8.Checked And nusi = True And kako = False And v.pre <> 3 Then
+        If CheckBox8.Checked And nusi = True And v.no > Val(last_res) And v.pre <> 3 Then
             Dim reply As String = kaeshiselect(v.message)
             If reply <> "" Then mastercoment(LIVEID, "", reply, cookies)
         End If
@@ -244,6 +244,7 @@ Partial Public Class Form1
 
     ''' <summary>The broadcast now live in a community, or "" when there is none.</summary>
     Private Function CotoLIVEID(ByVal co As String) As String
+        If cookies.Count = 0 Then cookieget()
         Dim req As HttpWebRequest = WebRequest.Create("http://live.nicovideo.jp/api/getplayerstatus?v=" & co)
         req.CookieContainer = cookies
         Try

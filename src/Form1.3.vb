@@ -78,10 +78,10 @@ Partial Public Class Form1
                 kako = False
 
             Else
-                ' While kako is set, past comments are being replayed. Once a number reaches
+                ' While kako is set, past comments are being replayed. Once a number passes
                 ' last_res from the thread reply, comments are live, and gap announcements and
                 ' speech apply.
-                If CInt(last_res) <= CInt(no) And kako = True Then
+                If CInt(last_res) < CInt(no) And kako = True Then
                     kako = False
 
                 End If
@@ -113,6 +113,8 @@ Partial Public Class Form1
             Else
                 tbl.Rows.Add(no, message, name, vpost, command, onlyname, id, pre, time, prepre, color)
             End If
+            ' Mono's grid raises no RowsAdded for a row added to its bound table.
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then DataGridView1_RowsAdded(DataGridView1, New DataGridViewRowsAddedEventArgs(DataGridView1.RowCount - 1, 1))
             ' les is read after the row is added. The grid follows new rows only while one of the
             ' last two rows is on screen, so a user who has scrolled up is not pulled down.
             les = DataGridView1.Rows.GetLastRow(DataGridViewElementStates.Displayed)

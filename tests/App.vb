@@ -1,4 +1,6 @@
+Imports System.Data.SQLite
 Imports System.IO
+Imports System.Reflection
 Imports System.Threading
 Imports WindowsApplication1
 
@@ -17,34 +19,41 @@ Public Class App
     Public Form As Form1
     Private failure As Exception
 
-    Public Sub New(Optional keepConfig As Boolean = False)
+    ''' <summary>Starts the program; with no config, it starts from empty databases and settings.</summary>
+    Public Sub New(Optional config As save = Nothing)
         Environment.CurrentDirectory = Folder
-        If Not keepConfig Then File.Delete(Path.Combine(Folder, "config.sav"))
+        For Each f As String In {"config.sav", "test.db", "comedata.db"}
+            File.Delete(Path.Combine(Folder, f))
+        Next
+        If config IsNot Nothing Then
+            Using sw As New FileStream(Path.Combine(Folder, "config.sav"), FileMode.Create)
+                Call New Xml.Serialization.XmlSerializer(GetType(save)).Serialize(sw, config)
+            End Using
+        End If
         uiThread = New Thread(Sub()
-                            Try
-                                AddHandler Application.ThreadException, Sub(s, e) failure = e.Exception
-                                app = New WindowsApplication1.My.MyApplication()
-                                app.Run(New String() {})
-                            Catch ex As Exception
-                                failure = ex
-                            End Try
-                        End Sub)
+                                  Try
+                                      AddHandler Application.ThreadException, Sub(s, e) failure = e.Exception
+                                      app = New WindowsApplication1.My.MyApplication()
+                                      app.Run(New String() {})
+                                  Catch ex As Exception
+                                      failure = ex
+                                  End Try
+                              End Sub)
         uiThread.SetApartmentState(ApartmentState.STA)
         uiThread.IsBackground = True
         uiThread.Start()
         Dim limit As Date = Date.Now.AddSeconds(30)
         Do
             Thread.Sleep(100)
-            If app IsNot Nothing AndAlso app.ApplicationContext IsNot Nothing Then Form = app.ApplicationContext.MainForm
             If failure IsNot Nothing Then Throw New Exception("the program did not start", failure)
+            If app IsNot Nothing AndAlso app.ApplicationContext IsNot Nothing Then Form = app.ApplicationContext.MainForm
             If Date.Now > limit Then Throw New TimeoutException("the main form did not show")
         Loop Until Form IsNot Nothing AndAlso Form.IsHandleCreated AndAlso Form.Visible
         ' Under Mono the form shows before its Load has run; Load binds the grid.
         WaitFor(Function() Form.DataGridView1.DataSource IsNot Nothing)
-        If failure IsNot Nothing Then Throw New Exception("the program failed", failure)
     End Sub
 
-    ''' <summary>Runs f on the program's thread, as a user's click would.</summary>
+    ''' <summary>Runs f on the program's thread, as a user's action would, and waits for it.</summary>
     Public Function Ui(Of T)(f As Func(Of T)) As T
         Return CType(Form.Invoke(f), T)
     End Function
@@ -53,14 +62,87 @@ Public Class App
         Form.Invoke(f)
     End Sub
 
+    ''' <summary>Starts f on the program's thread without waiting, for actions that open a dialog.</summary>
+    Public Sub Later(f As Action)
+        Form.BeginInvoke(f)
+    End Sub
+
     ''' <summary>Waits, letting the program's thread run, until the test's condition holds.</summary>
     Public Sub WaitFor(condition As Func(Of Boolean), Optional seconds As Integer = 20)
         Dim limit As Date = Date.Now.AddSeconds(seconds)
         Do Until Ui(condition)
+            If failure IsNot Nothing Then Throw New Exception("the program failed", failure)
             If Date.Now > limit Then Throw New TimeoutException("waited in vain")
             Thread.Sleep(100)
         Loop
     End Sub
+
+    ''' <summary>The open window of type T, waiting for it to show.</summary>
+    Public Function Window(Of T As Form)() As T
+        WaitFor(Function() Application.OpenForms.OfType(Of T)().Any(Function(f) f.Visible))
+        Return Ui(Function() Application.OpenForms.OfType(Of T)().First(Function(f) f.Visible))
+    End Function
+
+    ''' <summary>Answers the open message box with the button that gives result.</summary>
+    Public Sub Answer(caption As String, result As DialogResult)
+        WaitFor(Function() Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Text = caption And f.Visible))
+        Ui(Sub()
+               Dim box As Form = Application.OpenForms.Cast(Of Form)().First(Function(f) f.Text = caption And f.Visible)
+               box.Controls.OfType(Of Button)().First(Function(b) b.DialogResult = result Or b.Text = result.ToString()).PerformClick()
+           End Sub)
+    End Sub
+
+    ''' <summary>Raises a control's event the way the framework does for the user's input.</summary>
+    Public Shared Sub Raise(control As Control, name As String, e As EventArgs)
+        control.GetType().GetMethod("On" & name, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {e.GetType()}, Nothing).Invoke(control, New Object() {e})
+    End Sub
+
+    ''' <summary>Types an lv or co number into TextBox1 and clicks 接続, then waits for the title.</summary>
+    Public Sub Connect(number As String)
+        Ui(Sub()
+               Form.TextBox1.Text = number
+               Form.Button1.PerformClick()
+           End Sub)
+        WaitFor(Function() Form.Label16.Text.StartsWith("放送名"))
+    End Sub
+
+    Public Function Rows() As Integer
+        Return Ui(Function() Form.DataGridView1.RowCount)
+    End Function
+
+    Public Function Cell(row As Integer, column As Integer) As String
+        Return Ui(Function() CStr(Form.DataGridView1.Rows(row).Cells(column).Value))
+    End Function
+
+    ''' <summary>Waits for a row whose message is text, and gives its index.</summary>
+    Public Function RowOf(text As String) As Integer
+        Dim found As Integer = -1
+        WaitFor(Function()
+                    For i As Integer = 0 To Form.DataGridView1.RowCount - 1
+                        If CStr(Form.DataGridView1.Rows(i).Cells(1).Value) = text Then found = i
+                    Next
+                    Return found >= 0
+                End Function)
+        Return found
+    End Function
+
+    ''' <summary>Selects a row as a right click does and opens the grid's menu on it.</summary>
+    Public Sub OpenMenu(row As Integer)
+        Ui(Sub()
+               Form.DataGridView1.ClearSelection()
+               Form.DataGridView1.Rows(row).Selected = True
+               Form.ContextMenuStrip1.Show(Form.DataGridView1, New Point(5, 5))
+           End Sub)
+    End Sub
+
+    Public Shared Function Query(database As String, sql As String) As Object
+        Using db As New SQLiteConnection("Data Source=" & Path.Combine(Folder, database))
+            db.Open()
+            Dim cmd As SQLiteCommand = db.CreateCommand()
+            cmd.CommandText = sql
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If Form.IsHandleCreated Then Ui(Sub() Form.Close())

@@ -16,6 +16,7 @@ Public Class Services
         Broadcast.CommentPort = FreePort()
         Broadcast.AlertPort = FreePort()
         Broadcast.Start()
+        SpeechService.Speech.Said.Clear()
         Speech.Start()
         WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & Broadcast.HttpPort)
         Environment.SetEnvironmentVariable("COOKIE_USER_SESSION", signedIn)

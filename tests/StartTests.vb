@@ -1,4 +1,3 @@
-Imports System.Data.SQLite
 Imports System.IO
 
 Public Class StartTests
@@ -7,21 +6,21 @@ Public Class StartTests
         Using app As New App()
             Assert.IsType(Of WindowsApplication1.Form1)(app.Form)
             Assert.Equal(11, app.Ui(Function() app.Form.DataGridView1.Columns.Count))
+            Assert.Equal(2L, App.Query("test.db", "SELECT count(*) FROM sqlite_master WHERE type='table' AND name IN ('kote','kaesi')"))
             app.Ui(Sub()
                        app.Form.NumericUpDown1.Value = 250
                        app.Form.CheckBox16.Checked = True
+                       app.Form.ComboBox1.Text = "Firefox"
                    End Sub)
         End Using
-        Using db As New SQLiteConnection("Data Source=" & Path.Combine(App.Folder, "test.db"))
-            db.Open()
-            Dim cmd As SQLiteCommand = db.CreateCommand()
-            cmd.CommandText = "SELECT count(*) FROM sqlite_master WHERE type='table' AND name IN ('kote','kaesi')"
-            Assert.Equal(2L, CLng(cmd.ExecuteScalar()))
+        Dim saved As WindowsApplication1.save
+        Using sr As New FileStream(Path.Combine(App.Folder, "config.sav"), FileMode.Open)
+            saved = New Xml.Serialization.XmlSerializer(GetType(WindowsApplication1.save)).Deserialize(sr)
         End Using
-        Assert.True(File.Exists(Path.Combine(App.Folder, "config.sav")))
-        Using app As New App(keepConfig:=True)
+        Using app As New App(saved)
             Assert.Equal(250D, app.Ui(Function() app.Form.NumericUpDown1.Value))
             Assert.True(app.Ui(Function() app.Form.CheckBox16.Checked))
+            Assert.Equal("Firefox", app.Ui(Function() app.Form.ComboBox1.Text))
         End Using
     End Sub
 End Class

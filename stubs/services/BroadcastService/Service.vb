@@ -43,14 +43,14 @@ Public Class Service
     Private ReadOnly comments As New List(Of String)
     Private ReadOnly ng As New HashSet(Of String)
     Private ReadOnly watchers As New HashSet(Of String)
-    Private ReadOnly votes As New List(Of Integer)
+    Public ReadOnly votes As New List(Of Integer)
     Private vote As Integer
     Private ended As Boolean
 
     ' Users, videos, mylists, post keys
     Private ReadOnly names As New Dictionary(Of String, String)
     Private ReadOnly views As New Dictionary(Of String, Integer)
-    Private ReadOnly mylist As New HashSet(Of String)
+    Public ReadOnly mylist As New HashSet(Of String)
     Private ReadOnly postkeys As New HashSet(Of String)
     Private ReadOnly viewers As String() = {"2001", "2002", "a8Xk3bQ9zT", "2003", "Qm7pW2eRt5"}
     Private nextViewer As Integer
@@ -188,11 +188,15 @@ Public Class Service
         EndBroadcast()
     End Sub
 
+    ''' <summary>Ends the broadcast: its last comment is /disconnect, and the comment connections close.</summary>
     Private Sub EndBroadcast()
-        If ended Then Return
-        AddComment("394", "", "/disconnect", 2)
         SyncLock gate
+            If ended Then Return
             ended = True
+            Dim chat As String = "<chat thread=""" & ThreadId & """ no=""" & (comments.Count + 1) & """ vpos=""" & CLng((Date.UtcNow - StartTime).TotalMilliseconds / 10) &
+                """ date=""" & Unix(Date.UtcNow) & """ mail="""" user_id=""394"" premium=""2"">/disconnect</chat>"
+            comments.Add(chat)
+            Send(subscribers, chat)
             For Each s As Stream In subscribers
                 s.Close()
             Next
@@ -250,25 +254,19 @@ Public Class Service
         For Each message As String In Messages(s)
             If message.StartsWith("<thread ") Then
                 Dim from As Integer = Math.Abs(CInt(Val(Attribute(message, "res_from"))))
-                Dim past As String()
+                Dim count As Integer
                 SyncLock gate
-                    Dim count As Integer = comments.Count
-                    Dim reply As String = "<thread resultcode=""0"" thread=""" & ThreadId & """" &
-                        If(count > 0, " last_res=""" & count & """", "") &
-                        " ticket=""0x" & Hex(LiveNumber) & """ revision=""1"" server_time=""" & Unix(Date.UtcNow) & """/>"
-                    past = comments.Skip(Math.Max(0, count - from)).Where(Function(c) c IsNot Nothing).ToArray()
-                    Dim bytes As Byte() = Encoding.UTF8.GetBytes(reply & vbNullChar)
-                    s.Write(bytes, 0, bytes.Length)
+                    count = comments.Count
+                    Write(s, "<thread resultcode=""0"" thread=""" & ThreadId & """" & If(count > 0, " last_res=""" & count & """", "") &
+                        " ticket=""0x" & Hex(LiveNumber) & """ revision=""1"" server_time=""" & Unix(Date.UtcNow) & """/>")
                 End SyncLock
                 Thread.Sleep(100)
-                For Each c As String In past
-                    Dim bytes As Byte() = Encoding.UTF8.GetBytes(c & vbNullChar)
-                    s.Write(bytes, 0, bytes.Length)
-                Next
                 SyncLock gate
+                    ' The last res_from comments up to last_res, then any that came since.
+                    For Each c As String In comments.Skip(Math.Max(0, count - from)).Where(Function(x) x IsNot Nothing)
+                        Write(s, c)
+                    Next
                     If ended Then
-                        Dim bytes As Byte() = Encoding.UTF8.GetBytes("<chat thread=""" & ThreadId & """ no=""" & (comments.Count + 1) & """ date=""" & Unix(Date.UtcNow) & """ user_id=""394"" premium=""2"">/disconnect</chat>" & vbNullChar)
-                        s.Write(bytes, 0, bytes.Length)
                         client.Close()
                         Return
                     End If
@@ -297,6 +295,11 @@ Public Class Service
         SyncLock gate
             subscribers.Remove(s)
         End SyncLock
+    End Sub
+
+    Private Shared Sub Write(s As Stream, message As String)
+        Dim bytes As Byte() = Encoding.UTF8.GetBytes(message & vbNullChar)
+        s.Write(bytes, 0, bytes.Length)
     End Sub
 
     Private Sub ServeAlerts(client As TcpClient)
