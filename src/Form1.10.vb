@@ -87,6 +87,7 @@ Partial Public Class Form1
         Timer1.Enabled = False
         If thread.IsAlive Then thread.Abort()
         tcp.Close()
+        If thread.ThreadState <> ThreadState.Unstarted Then thread.Join(2000)
         tbl.Rows.Clear()
         Form7.DataGridView1.Rows.Clear()
         kako = True
@@ -422,9 +423,10 @@ Partial Public Class Form1
 
     Private Sub dougainfo(ByVal id As Object)
         Try
-            Dim wc As New WebClient
             Dim doc As New XmlDocument()
-            doc.LoadXml(New StreamReader(wc.OpenRead("http://ext.nicovideo.jp/api/getthumbinfo/" & CStr(id)), System.Text.Encoding.UTF8).ReadToEnd())
+            Using sr As New StreamReader(New WebClient().OpenRead("http://ext.nicovideo.jp/api/getthumbinfo/" & CStr(id)), System.Text.Encoding.UTF8)
+                doc.LoadXml(sr.ReadToEnd())
+            End Using
             Dim res As XmlNode = doc("nicovideo_thumb_response")
             Dim msg As String = ""
             If res.Attributes("status").Value = "ok" Then

@@ -161,7 +161,7 @@ Partial Public Class Form1
             ' New rows get an explicit White background; the double-click toggle treats White and
             ' unset alike.
             If DataGridView1.Rows(rcount).DefaultCellStyle.BackColor = Nothing Then
-                DataGridView1.Rows(rcount).DefaultCellStyle.BackColor = Color.White
+                DataGridView1.Rows(rcount).DefaultCellStyle.BackColor = System.Drawing.Color.White
             End If
             ' Stored last, so the next call's gap check compares against this number. An exception
             ' earlier leaves it unchanged, because the Catch is empty.

@@ -394,6 +394,7 @@ System.Text.Encoding.GetEncoding("UTF-8")
 
 
         Dim s As String = sr.ReadToEnd()
+        sr.Close()
     End Sub
 
     Public Sub livepic(ByVal lv As String, ByVal cookies As CookieContainer)
@@ -532,6 +533,7 @@ ehun:
         Dim sr As New System.IO.StreamReader(st, enc)
 
         Dim strline As String = sr.ReadToEnd()
+        sr.Close()
 
         Dim id As String
         Try
@@ -589,6 +591,7 @@ ehun:
 
 
         Dim ok As String = sr.ReadToEnd()
+        sr.Close()
         ' Success is any occurrence of "ok" in the response body.
         If InStr(1, ok, "ok") >= 1 Then
             MessageBox.Show("マイリストに登録しました", "")
@@ -616,6 +619,7 @@ ehun:
         Dim sr As New System.IO.StreamReader(st, enc)
 
         Dim strline As String = sr.ReadToEnd()
+        sr.Close()
 
         Dim id As String
         Try
@@ -671,6 +675,7 @@ ehun:
 
 
         Dim ok As String = sr.ReadToEnd()
+        sr.Close()
         If InStr(1, ok, "ok") >= 1 Then
             MessageBox.Show("マイリストに登録しました", "")
             Exit Sub

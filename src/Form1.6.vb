@@ -182,6 +182,7 @@ Partial Public Class Form1
         Dim objReader As System.IO.StreamReader = New System.IO.StreamReader(ResStream, encode)
         '内容をすべて読み取る
         Dim resHTML As String = objReader.ReadToEnd()
+        objReader.Close()
 
         Dim doc As XmlDocument = New XmlDocument()
         doc.LoadXml(resHTML)

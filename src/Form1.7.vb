@@ -389,6 +389,7 @@ Partial Public Class Form1
 
 
             itemString = sr.ReadToEnd
+            sr.Close()
             xmlDoc.LoadXml(itemString)
             NodeSmile = xmlDoc.Item("nicovideo_thumb_response")
             Dim bef As String
@@ -410,6 +411,7 @@ Partial Public Class Form1
             Dim itemString2 As String
 
             itemString2 = sr.ReadToEnd
+            sr.Close()
 
             Dim aft As String = "0"
             xmlDoc.LoadXml(itemString2)

@@ -330,6 +330,7 @@ Partial Public Class Form1
             st = cli.OpenRead("http://com.nicovideo.jp/community/" & conusi)
             sr = New System.IO.StreamReader(st, System.Text.Encoding.GetEncoding("UTF-8"))
             str = sr.ReadToEnd()
+            sr.Close()
             commuzyouhou = Mid(str, (InStr(1, str, "<title>") + 8), Len(str))
             commuzyouhou = Mid(commuzyouhou, 1, InStr(1, commuzyouhou, "</title>") - 2)
             commuzyouhou = Replace(commuzyouhou, "<title>", "")

@@ -80,14 +80,15 @@ Public Class App
     ''' <summary>The open window of type T, waiting for it to show.</summary>
     Public Function Window(Of T As Form)() As T
         WaitFor(Function() Application.OpenForms.OfType(Of T)().Any(Function(f) f.Visible))
-        Return Ui(Function() Application.OpenForms.OfType(Of T)().First(Function(f) f.Visible))
+        Return Ui(Function() Application.OpenForms.OfType(Of T)().Last(Function(f) f.Visible))
     End Function
 
     ''' <summary>Answers the open message box with the button that gives result.</summary>
     Public Sub Answer(caption As String, result As DialogResult)
-        WaitFor(Function() Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Text = caption And f.Visible))
+        Dim boxes = Function() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Text = caption And f.Visible And f.GetType().Name = "MessageBoxForm")
+        WaitFor(Function() boxes().Any())
         Ui(Sub()
-               Dim box As Form = Application.OpenForms.Cast(Of Form)().First(Function(f) f.Text = caption And f.Visible)
+               Dim box As Form = boxes().First()
                box.Controls.OfType(Of Button)().First(Function(b) b.DialogResult = result Or b.Text = result.ToString()).PerformClick()
            End Sub)
     End Sub
@@ -134,6 +135,13 @@ Public Class App
                Form.ContextMenuStrip1.Show(Form.DataGridView1, New Point(5, 5))
            End Sub)
     End Sub
+
+    ''' <summary>The settings the program saved on its last close.</summary>
+    Public Shared Function SavedConfig() As save
+        Using sr As New FileStream(Path.Combine(Folder, "config.sav"), FileMode.Open)
+            Return New Xml.Serialization.XmlSerializer(GetType(save)).Deserialize(sr)
+        End Using
+    End Function
 
     Public Shared Function Query(database As String, sql As String) As Object
         Using db As New SQLiteConnection("Data Source=" & Path.Combine(Folder, database))

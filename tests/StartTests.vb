@@ -1,5 +1,3 @@
-Imports System.IO
-
 Public Class StartTests
     <Fact>
     Public Sub StartOpensForm1WithItsTablesAndKeepsItsSettings()
@@ -13,11 +11,7 @@ Public Class StartTests
                        app.Form.ComboBox1.Text = "Firefox"
                    End Sub)
         End Using
-        Dim saved As WindowsApplication1.save
-        Using sr As New FileStream(Path.Combine(App.Folder, "config.sav"), FileMode.Open)
-            saved = New Xml.Serialization.XmlSerializer(GetType(WindowsApplication1.save)).Deserialize(sr)
-        End Using
-        Using app As New App(saved)
+        Using app As New App(App.SavedConfig())
             Assert.Equal(250D, app.Ui(Function() app.Form.NumericUpDown1.Value))
             Assert.True(app.Ui(Function() app.Form.CheckBox16.Checked))
             Assert.Equal("Firefox", app.Ui(Function() app.Form.ComboBox1.Text))

@@ -45,6 +45,7 @@ Public Class Service
     Private ReadOnly watchers As New HashSet(Of String)
     Public ReadOnly votes As New List(Of Integer)
     Private vote As Integer
+    Private choices As Integer
     Private ended As Boolean
 
     ' Users, videos, mylists, post keys
@@ -456,9 +457,11 @@ Public Class Service
                 Dim body As String = r.Form("body")
                 If body = "/vote showresult" Then body &= " per " & String.Join(" ", VoteShares())
                 If body.StartsWith("/vote start") Then
+                    Dim quoted As Integer = RegularExpressions.Regex.Matches(body, """(.+?)""").Count
                     SyncLock gate
                         votes.Clear()
                         vote += 1
+                        choices = If(quoted > 0, quoted, body.Split(" "c).Length - 2) - 1
                     End SyncLock
                 End If
                 If body.StartsWith("/prepare ") Then Watch(body.Substring(9).Trim())
@@ -558,7 +561,7 @@ Public Class Service
     Private Function VoteShares() As String()
         SyncLock gate
             Dim total As Integer = Math.Max(1, votes.Count)
-            Return Enumerable.Range(0, 4).Where(Function(i) i = 0 Or votes.Any(Function(x) x >= i)).Select(Function(i) CStr(votes.Where(Function(x) x = i).Count() * 1000 \ total)).ToArray()
+            Return Enumerable.Range(0, choices).Select(Function(i) CStr(votes.Where(Function(x) x = i).Count() * 1000 \ total)).ToArray()
         End SyncLock
     End Function
 

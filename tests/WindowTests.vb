@@ -1,0 +1,87 @@
+Imports System.Windows.Forms
+
+''' <summary>Jobs 9 and 11: the alert, windows and modes.</summary>
+Public Class WindowTests
+    <Fact>
+    Public Sub AnAlertForTheWatchedCommunityOrUserConnectsToItsBroadcast()
+        Using services As New Services(), app As New App()
+            app.Ui(Sub()
+                       app.Form.CheckBox6.Checked = True
+                       app.Form.ComboBox2.Text = "コミュ"
+                       app.Form.TextBox5.Text = "http://com.nicovideo.jp/community/co1002"
+                       app.Form.Button9.PerformClick()
+                   End Sub)
+            Assert.Equal("co1002", app.Ui(Function() app.Form.TextBox5.Text))
+            Assert.Equal("解除", app.Ui(Function() app.Form.Button9.Text))
+            Threading.Thread.Sleep(1000)
+            services.Broadcast.Command("alert co1003 1000")
+            services.Broadcast.Command("alert co1002 1000")
+            app.WaitFor(Function() app.Form.TextBox1.Text = "lv1000003")
+            app.WaitFor(Function() app.Form.Label16.Text = "放送名：テスト放送")
+            services.Broadcast.Command("/id 2001 アラートから")
+            app.RowOf("アラートから")
+
+            app.Ui(Sub() app.Form.Button9.PerformClick())
+            Assert.Equal("セット", app.Ui(Function() app.Form.Button9.Text))
+            Assert.Equal("", app.Ui(Function() app.Form.TextBox5.Text))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SettingsShowAndHideAndTheLayoutFollowsTheWindow()
+        Using app As New App()
+            Dim height As Integer = app.Ui(Function() app.Form.DataGridView1.Height)
+            app.Ui(Sub() app.Form.Button3.PerformClick())
+            Assert.False(app.Ui(Function() app.Form.GroupBox1.Visible))
+            Assert.True(app.Ui(Function() app.Form.DataGridView1.Height) > height)
+            app.Ui(Sub() app.Form.Button4.PerformClick())
+            Assert.True(app.Ui(Function() app.Form.GroupBox1.Visible))
+            Assert.Equal(app.Ui(Function() app.Form.GroupBox1.Top - app.Form.DataGridView1.Top), app.Ui(Function() app.Form.DataGridView1.Height))
+            app.Ui(Sub() app.Form.Width = 800)
+            Assert.Equal(790, app.Ui(Function() app.Form.DataGridView1.Width))
+
+            app.Ui(Sub() App.Raise(app.Form.Panel1, "MouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 1, 1, 0)))
+            Assert.Equal(0, app.Ui(Function() app.Form.Panel6.Left))
+            app.Ui(Sub() App.Raise(app.Form.Panel2, "MouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 1, 1, 0)))
+            Assert.Equal(0, app.Ui(Function() app.Form.Panel3.Left))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AlwaysOnTopStaysAcrossTheOtherWindows()
+        Using app As New App()
+            app.Ui(Sub() app.Form.CheckBox7.Checked = True)
+            Assert.True(app.Ui(Function() app.Form.TopMost))
+            app.Ui(Sub() app.Form.Button17.PerformClick())
+            Dim log As WindowsApplication1.oldlogform = app.Window(Of WindowsApplication1.oldlogform)()
+            Assert.False(app.Ui(Function() app.Form.TopMost))
+            app.Ui(Sub() log.Close())
+            Assert.True(app.Ui(Function() app.Form.TopMost))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PreviewBrowserModeAndVideoDetailsOpen()
+        Using services As New Services(), app As New App()
+            app.Connect("lv1000001")
+            app.Ui(Sub() app.Form.Button11.PerformClick())
+            Dim preview As WindowsApplication1.Form8 = app.Window(Of WindowsApplication1.Form8)()
+            Assert.Equal("http://live.nicovideo.jp/liveplayer.swf?v=lv1000001", app.Ui(Function() preview.AxShockwaveFlash1.Movie))
+            Assert.Equal("放送名：テスト放送 http://live.nicovideo.jp/watch/lv1000001", app.Ui(Function() preview.Text))
+
+            app.Ui(Sub() app.Form.Button12.PerformClick())
+            Assert.True(app.Ui(Function() app.Form.WebBrowser1.Visible))
+            Assert.Equal("コメントモード", app.Ui(Function() app.Form.Button12.Text))
+            app.Ui(Sub() app.Form.Button12.PerformClick())
+            Assert.False(app.Ui(Function() app.Form.WebBrowser1.Visible))
+            app.Ui(Sub() app.Form.TextBox7.Text = "ブラウザモードON")
+            app.Window(Of WindowsApplication1.webb)()
+
+            services.Broadcast.Command("/id 2001 これ見て sm12 です")
+            Dim row As Integer = app.RowOf("これ見て sm12 です")
+            app.Ui(Sub() App.Raise(app.Form.DataGridView1, "CellClick", New DataGridViewCellEventArgs(1, row)))
+            app.WaitFor(Function() app.Form.AlertWindow1.Visible And app.Form.AlertWindow1.Title = "動画詳細")
+            Assert.StartsWith("動画sm12" & vbCrLf & "再生数:12", app.Ui(Function() app.Form.AlertWindow1.Message))
+        End Using
+    End Sub
+End Class
