@@ -75,8 +75,9 @@ Namespace Youryella.Windows.Forms
         End Sub
 
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
-            TextRenderer.DrawText(e.Graphics, Title, TitleFont, New Point(8, 6), TitleForeColor)
-            TextRenderer.DrawText(e.Graphics, Message, Font, New Rectangle(8, 30, Width - 16, Height - 36), ForeColor, TextFormatFlags.WordBreak)
+            Dim left As Integer = If(BackgroundImage Is Nothing, 8, 58)
+            TextRenderer.DrawText(e.Graphics, Title, TitleFont, New Point(left, 6), TitleForeColor)
+            TextRenderer.DrawText(e.Graphics, Message, Font, New Rectangle(left, 30, Width - left - 8, Height - 36), ForeColor, TextFormatFlags.WordBreak)
             If ShowCloseButton Then TextRenderer.DrawText(e.Graphics, "×", Font, New Point(Width - 18, 4), ForeColor)
         End Sub
     End Class
