@@ -15,7 +15,18 @@ Public Class App
 
     Public Shared ReadOnly Folder As String = Path.GetDirectoryName(GetType(Form1).Assembly.Location)
     Private ReadOnly uiThread As Thread
-    Private app As WindowsApplication1.My.MyApplication
+    Private app As Program
+    Private shown As Boolean
+
+    ''' <summary>The program's own application, told when its main form has shown (after its Load).</summary>
+    Private Class Program
+        Inherits WindowsApplication1.My.MyApplication
+        Public Shown As Action
+        Protected Overrides Sub OnCreateMainForm()
+            MyBase.OnCreateMainForm()
+            AddHandler MainForm.Shown, Sub() Shown()
+        End Sub
+    End Class
     Public Form As Form1
     Private failure As Exception
 
@@ -33,7 +44,7 @@ Public Class App
         uiThread = New Thread(Sub()
                                   Try
                                       AddHandler Application.ThreadException, Sub(s, e) failure = e.Exception
-                                      app = New WindowsApplication1.My.MyApplication()
+                                      app = New Program With {.Shown = Sub() shown = True}
                                       app.Run(New String() {})
                                   Catch ex As Exception
                                       failure = ex
@@ -48,9 +59,7 @@ Public Class App
             If failure IsNot Nothing Then Throw New Exception("the program did not start", failure)
             If app IsNot Nothing AndAlso app.ApplicationContext IsNot Nothing Then Form = app.ApplicationContext.MainForm
             If Date.Now > limit Then Throw New TimeoutException("the main form did not show")
-        Loop Until Form IsNot Nothing AndAlso Form.IsHandleCreated AndAlso Form.Visible
-        ' Under Mono the form shows before its Load has run; Load binds the grid.
-        WaitFor(Function() Form.DataGridView1.DataSource IsNot Nothing)
+        Loop Until shown
     End Sub
 
     ''' <summary>Runs f on the program's thread, as a user's action would, and waits for it.</summary>

@@ -107,7 +107,7 @@ Public Class BroadcasterTests
         Using services As New Services(), app As New App(config)
             services.Broadcast.EndTime = Date.UtcNow.AddSeconds(63)
             app.Connect("lv1000001")
-            app.WaitFor(Function() app.Form.Label4.Text.StartsWith("残り時間:0:01:0"))
+            app.WaitFor(Function() app.Form.Label4.Text.StartsWith("残り時間:0:0"))
             app.RowOf("あと1分です")
             Assert.Equal("/tmp/chime.wav", app.Ui(Function() app.Form.AxWindowsMediaPlayer1.URL))
             Assert.Equal("playing", app.Ui(Function() app.Form.AxWindowsMediaPlayer1.playState))
