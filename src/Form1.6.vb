@@ -240,7 +240,7 @@ Partial Public Class Form1
                         ' padding as well as empty gaps between frames.
                         re = postcome.Split(New String() {vbNullChar}, StringSplitOptions.RemoveEmptyEntries)
                         For Each k In re
-                            If (postcome.StartsWith("<chat date")) Then
+                            If (k.StartsWith("<chat date")) Then
 
 
                                 postcome = lv(k)
@@ -740,9 +740,9 @@ Partial Public Class Form1
 
     Private Sub AToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AToolStripMenuItem.Click
         ankekaitou(LIVEID, "0", cookies)
-        ' Item 10 is addressed by position. Once any vote is sent, it is hidden together with A to
-        ' D.
-        ContextMenuStrip1.Items(10).Visible = False
+        ' Item 8, アンケートに答える, is addressed by position. Once any vote is sent, it is hidden
+        ' together with A to D.
+        ContextMenuStrip1.Items(8).Visible = False
         AToolStripMenuItem.Visible = False
         BToolStripMenuItem.Visible = False
         CToolStripMenuItem.Visible = False
@@ -751,7 +751,7 @@ Partial Public Class Form1
 
     Private Sub BToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BToolStripMenuItem.Click
         ankekaitou(LIVEID, "1", cookies)
-        ContextMenuStrip1.Items(10).Visible = False
+        ContextMenuStrip1.Items(8).Visible = False
         AToolStripMenuItem.Visible = False
         BToolStripMenuItem.Visible = False
         CToolStripMenuItem.Visible = False
@@ -760,7 +760,7 @@ Partial Public Class Form1
 
     Private Sub CToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CToolStripMenuItem.Click
         ankekaitou(LIVEID, "2", cookies)
-        ContextMenuStrip1.Items(10).Visible = False
+        ContextMenuStrip1.Items(8).Visible = False
         AToolStripMenuItem.Visible = False
         BToolStripMenuItem.Visible = False
         CToolStripMenuItem.Visible = False
@@ -769,7 +769,7 @@ Partial Public Class Form1
 
     Private Sub DToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DToolStripMenuItem.Click
         ankekaitou(LIVEID, "3", cookies)
-        ContextMenuStrip1.Items(10).Visible = False
+        ContextMenuStrip1.Items(8).Visible = False
         AToolStripMenuItem.Visible = False
         BToolStripMenuItem.Visible = False
         CToolStripMenuItem.Visible = False

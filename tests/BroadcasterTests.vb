@@ -137,6 +137,8 @@ Public Class BroadcasterTests
             Assert.False(app.Ui(Function() app.Form.DToolStripMenuItem.Visible))
             app.Ui(Sub() app.Form.BToolStripMenuItem.PerformClick())
             Assert.Equal({1}, services.Broadcast.votes.ToArray())
+            Assert.False(app.Ui(Function() app.Form.アンケートに答えるToolStripMenuItem.Available))
+            Assert.True(app.Ui(Function() app.Form.フォント設定ToolStripMenuItem.Available))
             app.Ui(Sub() app.Form.anresult.PerformClick())
             app.RowOf("/vote showresult per 0 1000 0")
             app.Ui(Sub() app.Form.anend.PerformClick())

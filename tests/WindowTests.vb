@@ -13,7 +13,7 @@ Public Class WindowTests
                    End Sub)
             Assert.Equal("co1002", app.Ui(Function() app.Form.TextBox5.Text))
             Assert.Equal("解除", app.Ui(Function() app.Form.Button9.Text))
-            Threading.Thread.Sleep(1000)
+            app.WaitFor(Function() services.Broadcast.AlertWatchersCount() = 1)
             services.Broadcast.Command("alert co1003 1000")
             services.Broadcast.Command("alert co1002 1000")
             app.WaitFor(Function() app.Form.TextBox1.Text = "lv1000003")
@@ -24,6 +24,17 @@ Public Class WindowTests
             app.Ui(Sub() app.Form.Button9.PerformClick())
             Assert.Equal("セット", app.Ui(Function() app.Form.Button9.Text))
             Assert.Equal("", app.Ui(Function() app.Form.TextBox5.Text))
+
+            ' A user is watched by id.
+            app.Ui(Sub()
+                       app.Form.ComboBox2.Text = "ユーザー"
+                       app.Form.TextBox5.Text = "3000"
+                       app.Form.Button9.PerformClick()
+                   End Sub)
+            app.WaitFor(Function() services.Broadcast.AlertWatchersCount() >= 1)
+            Threading.Thread.Sleep(500)
+            services.Broadcast.Command("alert co1009 3000")
+            app.WaitFor(Function() app.Form.TextBox1.Text = "lv1000004")
         End Using
     End Sub
 
@@ -77,11 +88,12 @@ Public Class WindowTests
             app.Ui(Sub() app.Form.TextBox7.Text = "ブラウザモードON")
             app.Window(Of WindowsApplication1.webb)()
 
-            services.Broadcast.Command("/id 2001 これ見て sm12 です")
-            Dim row As Integer = app.RowOf("これ見て sm12 です")
+            ' With several codes in a comment, the last kind checked (sm, nm, ze, so) is the one shown.
+            services.Broadcast.Command("/id 2001 これ見て so12 sm34 です")
+            Dim row As Integer = app.RowOf("これ見て so12 sm34 です")
             app.Ui(Sub() App.Raise(app.Form.DataGridView1, "CellClick", New DataGridViewCellEventArgs(1, row)))
             app.WaitFor(Function() app.Form.AlertWindow1.Visible And app.Form.AlertWindow1.Title = "動画詳細")
-            Assert.StartsWith("動画sm12" & vbCrLf & "再生数:12", app.Ui(Function() app.Form.AlertWindow1.Message))
+            Assert.StartsWith("動画so12" & vbCrLf & "再生数:12", app.Ui(Function() app.Form.AlertWindow1.Message))
         End Using
     End Sub
 End Class

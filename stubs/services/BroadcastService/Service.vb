@@ -319,6 +319,13 @@ Public Class Service
         End SyncLock
     End Sub
 
+    ''' <summary>How many connections watch for alerts.</summary>
+    Public Function AlertWatchersCount() As Integer
+        SyncLock gate
+            Return alertWatchers.Count
+        End SyncLock
+    End Function
+
     Private alertNo As Integer
     Private Sub SendAlert(text As String)
         alertNo += 1
