@@ -8,23 +8,13 @@ Namespace AxWMPLib
         Inherits Control
         Implements ISupportInitialize
 
-        Private _url As String = ""
         Public ReadOnly Property Ctlcontrols As New WMPControls(Me)
         Public ReadOnly Property settings As New WMPSettings()
         Public Property OcxState As AxHost.State
         ''' <summary>"playing" after play, "stopped" after stop, "" before either.</summary>
         Public Property playState As String = ""
 
-        ''' <summary>Setting a URL starts playing it, as the real control does with autoStart.</summary>
-        Public Property URL As String
-            Get
-                Return _url
-            End Get
-            Set(value As String)
-                _url = value
-                If Not String.IsNullOrEmpty(value) Then Ctlcontrols.play()
-            End Set
-        End Property
+        Public Property URL As String = ""
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
