@@ -45,8 +45,9 @@ Partial Public Class Form1
         ComboBox1.Items.AddRange(New String() {"IE", "Firefox", "Chrome", "Opera", "Safari", "Lunascape"})
         ComboBox2.Items.AddRange(New String() {"コミュ", "ユーザー"})
         ComboBox2.Text = "コミュ"
-        lestcomentCombo.Items.AddRange(New String() {"1分", "2分", "3分", "5分", "10分"})
-        lestsoundCombo.Items.AddRange(New String() {"1分", "2分", "3分", "5分", "10分"})
+        Dim minutes As String() = {"1分", "2分", "3分", "5分", "10分"}
+        lestcomentCombo.Items.AddRange(minutes)
+        lestsoundCombo.Items.AddRange(minutes)
         Label18.Text = "vol=" & TrackBar1.Value
         If File.Exists(My.Application.Info.DirectoryPath & "\config.sav") Then
             configload()

@@ -289,8 +289,7 @@ Public Class Service
                     no = AddComment(shown, mail, text, CInt(Val(Attribute(message, "premium"))))
                     If no = 0 Then status = 1
                 End If
-                Dim result As Byte() = Encoding.UTF8.GetBytes("<chat_result thread=""" & ThreadId & """ status=""" & status & """ no=""" & no & """/>" & vbNullChar)
-                s.Write(result, 0, result.Length)
+                Write(s, "<chat_result thread=""" & ThreadId & """ status=""" & status & """ no=""" & no & """/>")
             End If
         Next
         SyncLock gate
@@ -307,8 +306,7 @@ Public Class Service
         Dim s As NetworkStream = client.GetStream()
         For Each message As String In Messages(s)
             If message.StartsWith("<thread ") Then
-                Dim bytes As Byte() = Encoding.UTF8.GetBytes("<thread resultcode=""0"" thread=""1000000000"" ticket=""0x1"" server_time=""" & Unix(Date.UtcNow) & """/>" & vbNullChar)
-                s.Write(bytes, 0, bytes.Length)
+                Write(s, "<thread resultcode=""0"" thread=""1000000000"" ticket=""0x1"" server_time=""" & Unix(Date.UtcNow) & """/>")
                 SyncLock gate
                     alertWatchers.Add(s)
                 End SyncLock
