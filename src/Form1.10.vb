@@ -362,6 +362,11 @@ Partial Public Class Form1
         コテハン管理.Show()
     End Sub
 
+    Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
+        If TopMost Then TopMost = False
+        コメント返し管理.Show()
+    End Sub
+
     '設定の表示----------------------------------------------------------------------
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         GroupBox1.Visible = True

@@ -190,10 +190,28 @@ Public Class BroadcasterTests
     Public Sub BspRepliesCountersAndNoticesWork()
         Using services As New Services(), app As New App()
             app.Connect("lv1000001")
-            App.Query("test.db", "INSERT INTO kaesi (coment,kaesi) VALUES ('こんにちは','いらっしゃい')")
+            app.Ui(Sub()
+                       app.Form.TabControl1.SelectedTab = app.Form.TabPage5
+                       app.Form.Button10.PerformClick()
+                   End Sub)
+            Dim replies As WindowsApplication1.コメント返し管理 = app.Window(Of WindowsApplication1.コメント返し管理)()
+            For Each pair In {({"こんにちは", "いらっしゃい"}), ({"こんにちは", "ようこそ"}), ({"ばんわ", "ばんわー"})}
+                app.Ui(Sub()
+                           replies.TextBox1.Text = pair(0)
+                           replies.TextBox2.Text = pair(1)
+                           replies.Button1.PerformClick()
+                       End Sub)
+            Next
+            app.Ui(Sub()
+                       replies.DataGridView1.ClearSelection()
+                       replies.DataGridView1.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = "ばんわ").Selected = True
+                       replies.Button2.PerformClick()
+                   End Sub)
+            Assert.Equal(1, app.Ui(Function() replies.DataGridView1.RowCount))
+            Assert.Equal("ようこそ", app.Ui(Function() CStr(replies.DataGridView1.Rows(0).Cells(1).Value)))
             app.Ui(Sub() app.Form.CheckBox8.Checked = True)
             services.Broadcast.Command("/id 2001 こんにちは")
-            app.RowOf("いらっしゃい")
+            app.RowOf("ようこそ")
 
             Assert.True(app.Ui(Function() app.Form.Panel6.Visible))
             app.Ui(Sub()
