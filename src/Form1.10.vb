@@ -41,6 +41,8 @@ Partial Public Class Form1
         DataGridView1.Columns(9).Visible = False
         DataGridView1.Columns(10).Visible = False
         DataGridView1.RowsDefaultCellStyle.Font = DataGridView1.DefaultCellStyle.Font
+        ' Mono's TextBox has a menu of its own that it shows in preference to ContextMenuStrip2.
+        TextBox1.ContextMenu = Nothing
 
         ComboBox1.Items.AddRange(New String() {"IE", "Firefox", "Chrome", "Opera", "Safari", "Lunascape"})
         ComboBox2.Items.AddRange(New String() {"コミュ", "ユーザー"})
@@ -412,7 +414,7 @@ Partial Public Class Form1
             Button12.Text = "コメントモード"
         Else
             WebBrowser1.Visible = False
-            DataGridView1.BringToFront()
+            Button15.SendToBack()
             Button12.Text = "ブラウザモード"
         End If
     End Sub

@@ -260,6 +260,9 @@ Partial Public Class Form1
             End Using
         Catch e As Sockets.SocketException
             Console.WriteLine(e.Message)
+        Catch e As IO.IOException
+            ' Under Mono the abort from Button9_Click arrives wrapped in an IOException.
+            Console.WriteLine(e.Message)
         End Try
 
     End Sub
@@ -342,8 +345,8 @@ Partial Public Class Form1
             arobject = ""
             ComboBox2.Enabled = True
             TextBox5.Enabled = True
-            ' Aborting the thread raises ThreadAbortException inside connect, which catches only
-            ' SocketException.
+            ' Aborting the thread ends connect's blocking read; connect catches the IOException
+            ' that Mono wraps the abort in.
             If arthread.IsAlive Then
                 arthread.Abort()
             End If

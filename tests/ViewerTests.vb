@@ -28,6 +28,35 @@ Public Class ViewerTests
     End Sub
 
     <Fact>
+    Public Sub TheGridFollowsNewCommentsUntilTheUserScrollsUp()
+        ' The grid follows only when sorted by number, as the saved settings sort it from the second start.
+        Using first As New App()
+        End Using
+        Using services As New Services(), app As New App(App.SavedConfig())
+            app.Connect("lv1000001")
+            Dim grid As DataGridView = app.Form.DataGridView1
+            Dim top = Function()
+                          grid.Update()
+                          Return grid.Rows.GetFirstRow(DataGridViewElementStates.Displayed)
+                      End Function
+            For i As Integer = 1 To 20
+                services.Broadcast.Command("コメント" & i)
+                app.RowOf("コメント" & i)
+            Next
+            app.Ui(top)
+            Assert.True(app.Ui(Function() grid.Rows(grid.RowCount - 2).Displayed))
+
+            For i As Integer = 1 To 3
+                app.Ui(Sub() App.Raise(grid, "MouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, 120)))
+            Next
+            Dim scrolled As Integer = app.Ui(top)
+            services.Broadcast.Command("上を読んでいる間")
+            app.RowOf("上を読んでいる間")
+            Assert.Equal(scrolled, app.Ui(top))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PastCommentsFollowTheCheckBoxAndTheirCount()
         Using services As New Services(), app As New App()
             For i As Integer = 1 To 5
@@ -121,6 +150,10 @@ Public Class ViewerTests
     <Fact>
     Public Sub TheTextBoxMenuPastesConnectsAndCopies()
         Using services As New Services(), app As New App()
+            ' A right click reaches the box as the window system's WM_CONTEXTMENU; Mono's own menu would not return.
+            app.Later(Sub() GetType(TextBox).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(app.Form.TextBox1, New Object() {Message.Create(app.Form.TextBox1.Handle, &H7B, app.Form.TextBox1.Handle, IntPtr.Zero)}))
+            app.WaitFor(Function() app.Form.ContextMenuStrip2.Visible)
+            app.Ui(Sub() app.Form.ContextMenuStrip2.Close())
             app.Ui(Sub()
                        Clipboard.SetText("見てね http://live.nicovideo.jp/watch/co1001")
                        app.Form.貼り付けて接続ToolStripMenuItem.PerformClick()

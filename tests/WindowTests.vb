@@ -21,7 +21,14 @@ Public Class WindowTests
             services.Broadcast.Command("/id 2001 アラートから")
             app.RowOf("アラートから")
 
+            ' 解除 breaks off the watcher's read. The test host keeps an exception that ends a thread
+            ' from ending the process, as it ends the program, so the test reads what connect reports.
+            Dim standard As IO.TextWriter = Console.Out, output As New IO.StringWriter()
+            Console.SetOut(output)
             app.Ui(Sub() app.Form.Button9.PerformClick())
+            app.WaitFor(Function() output.ToString().Contains("transport connection"))
+            Console.SetOut(standard)
+            app.WaitFor(Function() services.Broadcast.AlertWatchersCount() = 0)
             Assert.Equal("セット", app.Ui(Function() app.Form.Button9.Text))
             Assert.Equal("", app.Ui(Function() app.Form.TextBox5.Text))
 
@@ -80,11 +87,15 @@ Public Class WindowTests
             Assert.Equal("http://live.nicovideo.jp/liveplayer.swf?v=lv1000001", app.Ui(Function() preview.AxShockwaveFlash1.Movie))
             Assert.Equal("放送名：テスト放送 http://live.nicovideo.jp/watch/lv1000001", app.Ui(Function() preview.Text))
 
+            ' The controls front to back, but for the browser, which is hidden in comment mode.
+            Dim shown = Function() String.Join(",", app.Form.Controls.Cast(Of Control)().Where(Function(c) c IsNot app.Form.WebBrowser1).Select(Function(c) c.Name))
+            Dim comments As String = app.Ui(shown)
             app.Ui(Sub() app.Form.Button12.PerformClick())
             Assert.True(app.Ui(Function() app.Form.WebBrowser1.Visible))
             Assert.Equal("コメントモード", app.Ui(Function() app.Form.Button12.Text))
             app.Ui(Sub() app.Form.Button12.PerformClick())
             Assert.False(app.Ui(Function() app.Form.WebBrowser1.Visible))
+            Assert.Equal(comments, app.Ui(shown))
             app.Ui(Sub() app.Form.TextBox7.Text = "ブラウザモードON")
             app.Window(Of WindowsApplication1.webb)()
 
