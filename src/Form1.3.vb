@@ -114,12 +114,13 @@ Partial Public Class Form1
                 tbl.Rows.Add(no, message, name, vpost, command, onlyname, id, pre, time, prepre, color)
             End If
             ' Mono's grid raises no RowsAdded for a row added to its bound table.
-            If Type.GetType("Mono.Runtime") IsNot Nothing Then DataGridView1_RowsAdded(DataGridView1, New DataGridViewRowsAddedEventArgs(DataGridView1.RowCount - 1, 1))
+            Dim mono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+            If mono Then DataGridView1_RowsAdded(DataGridView1, New DataGridViewRowsAddedEventArgs(DataGridView1.RowCount - 1, 1))
             ' les is read after the row is added. The grid follows new rows only while one of the
             ' last two rows is on screen, so a user who has scrolled up is not pulled down.
             ' Mono marks rows Displayed and sizes its scroll bar only when the grid paints, and
             ' leaves rows that scrolled out below marked Displayed.
-            DataGridView1.Update()
+            If mono Then DataGridView1.Update()
             les = DataGridView1.Rows.GetLastRow(DataGridViewElementStates.Displayed)
             les = Math.Min(les, DataGridView1.Rows.GetFirstRow(DataGridViewElementStates.Displayed) + DataGridView1.DisplayedRowCount(True) - 1)
             If DataGridView1.Rows.Count <> 0 And les >= DataGridView1.Rows.Count - 2 And DataGridView1.SortOrder = SortOrder.Ascending Then
@@ -127,7 +128,7 @@ Partial Public Class Form1
                 'スクロールを一番下までする
                 DataGridView1.FirstDisplayedScrollingRowIndex = DataGridView1.RowCount - 1
                 ' Mono's setter moves only the scroll bar; the rows drawn follow its mouse wheel.
-                If Type.GetType("Mono.Runtime") IsNot Nothing Then GetType(DataGridView).GetMethod("OnMouseWheel", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(DataGridView1, New Object() {New MouseEventArgs(MouseButtons.None, 0, 0, 0, -120)})
+                If mono Then GetType(DataGridView).GetMethod("OnMouseWheel", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(DataGridView1, New Object() {New MouseEventArgs(MouseButtons.None, 0, 0, 0, -120)})
 
 
             Else
