@@ -185,8 +185,8 @@ Partial Public Class Form1
 
         Dim thread As System.Threading.Thread
 
-        ' Speech runs on its own thread so it does not hold up the grid update. bouyomi2 reads
-        ' forboumsg, so the field is set before each Start.
+        ' Speech runs on its own thread so it does not hold up the grid update. Each thread is
+        ' handed its own message, so a comment that follows at once cannot replace it.
         thread = New System.Threading.Thread(AddressOf bouyomi2)
 
         If CheckBox1.Checked = True And kako = False Then
@@ -198,15 +198,15 @@ Partial Public Class Form1
             ElseIf InStr(1, msg, "/press", vbTextCompare) = 1 Or InStr(1, msg, "/disc", vbTextCompare) = 1 Then
                 If CheckBox12.Checked = False Then
                     forboumsg = msg
-                    thread.Start()
+                    thread.Start(msg)
 
                 End If
             ElseIf prepre = 3 And CheckBox14.Checked = False Then
                 forboumsg = msg
-                thread.Start()
+                thread.Start(msg)
             ElseIf (prepre <> 3 And InStr(1, msg, "/press", vbTextCompare) <> 1) Or (InStr(1, msg, "/disc", vbTextCompare) <> 1 And CheckBox12.Checked = True) Then
                 forboumsg = msg
-                thread.Start()
+                thread.Start(msg)
             End If
         End If
     End Sub
@@ -214,9 +214,9 @@ Partial Public Class Form1
     ''' <summary>
     ''' Speech errors are ignored, and the field is cleared after each message.
     ''' </summary>
-    Private Sub bouyomi2()
+    Private Sub bouyomi2(ByVal msg As Object)
         Try
-            bou.Mozi("", forboumsg)
+            bou.Mozi("", msg)
             forboumsg = ""
         Catch ex As Exception
 
@@ -342,11 +342,12 @@ Partial Public Class Form1
             Dim size As Integer
             Dim msg As String
             Dim arr() As String
+            ' The decoder keeps the bytes of a character that a read splits until the next read.
+            Dim dec As Decoder = Encoding.UTF8.GetDecoder()
+            Dim chars(Encoding.UTF8.GetMaxCharCount(2049)) As Char
 
             While True
-                ' A VB array bound, so this is 2049 bytes. The whole buffer is decoded whatever
-                ' size was read, so unused zero bytes become NUL characters that the
-                ' RemoveEmptyEntries split discards.
+                ' A VB array bound, so this is 2049 bytes. Only the bytes read are decoded.
                 buffer = New Byte(2048) {}
                 If thread.IsAlive = False Then
 
@@ -358,7 +359,7 @@ Partial Public Class Form1
                     Exit While
                 End If
 
-                msg = (Encoding.UTF8).GetString(buffer)
+                msg = New String(chars, 0, dec.GetChars(buffer, 0, size, chars, 0))
                 ' The fragment kept from the previous read goes in front, since a read can end in
                 ' the middle of a chat element.
                 msg = buf + msg
@@ -373,7 +374,7 @@ Partial Public Class Form1
                     If info.gethartbeat(LIVEID, cookies) <> "ok" Then
 
                         Dim comd As New XmlDocument
-                        comd.LoadXml(msg)
+                        comd.LoadXml(Array.Find(arr, Function(x) x.Contains("/disconnect")))
                         Dim c As XmlNode = comd.Item("chat")
                         If Not msg.StartsWith("<thread resultcode") Then
                             If c.Attributes("premium").Value = 2 Then
@@ -394,8 +395,9 @@ Partial Public Class Form1
                 If InStr(1, msg, "<thread resultcode=", CompareMethod.Binary) >= 1 Then
                     '<thread resultcode="0" thread="1371183694" version="20061206" last_res="339" ticket="0xa153a72" server_time="1371183693" />
 
+                    ' Only the thread element is parsed; the chunk may hold chat elements after it.
                     Dim ln As New XmlDocument
-                    ln.LoadXml(msg)
+                    ln.LoadXml(Array.Find(arr, Function(x) x.StartsWith("<thread resultcode=")))
                     Dim r As XmlNode = ln.Item("thread")
                     ' A thread with no comments has no last_res, so the counts start from 0.
                     If InStr(1, msg, "last_res", CompareMethod.Binary) <> 0 Then

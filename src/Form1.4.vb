@@ -19,20 +19,28 @@ Partial Public Class Form1
         ' The command must start the comment. Any other comment hides the poll menu.
         If InStr(1, come, "/vote start") = 1 Then
             アンケートに答えるToolStripMenuItem.Visible = True
+            ' Choices left from an earlier poll are hidden; this poll shows its own.
+            AToolStripMenuItem.Visible = False
+            BToolStripMenuItem.Visible = False
+            CToolStripMenuItem.Visible = False
+            DToolStripMenuItem.Visible = False
             Dim caaa As String = Replace(come, "/vote start ", "")
             If InStr(1, caaa, """") = 1 Then
                 Dim co(5) As String
                 Dim v As Integer
                 ' Each quoted string fills the next slot, with co(0) as the question and co(1)
                 ' onward as the options. For example, /vote start "Q" "A" "B" gives co(0)="Q",
-                ' co(1)="A" and co(2)="B".
+                ' co(1)="A" and co(2)="B". Quoted strings past the sixth are left out.
                 For Each m As Match In Regex.Matches(caaa, """(.+?)""")
+                    If v > 5 Then Exit For
                     co(v) = Replace(m.Groups(1).Value, """", "")
                     v = v + 1
                 Next m
                 ' Unfilled slots of co are Nothing, and VB treats Nothing = "" as True, so co(3) =
-                ' "" means only the question and two options were quoted.
-                If co(3) = "" Then
+                ' "" means only the question and two options were quoted. One option shows no
+                ' choices, as in the unquoted form.
+                If co(2) = "" Then
+                ElseIf co(3) = "" Then
                     AToolStripMenuItem.Visible = True
                     BToolStripMenuItem.Visible = True
                     AToolStripMenuItem.Text = "1:" + Left2(co(1).ToString, 8)

@@ -79,6 +79,8 @@ Partial Public Class Form1
 
     End Sub
     Private Sub urlfilter(ByVal come)
+        ' A comment with no link opens nothing.
+        If InStr(1, come, "http://") = 0 Then Exit Sub
         come = Mid(come, InStr(1, come, "http://"), Len(come))
 
         Dim kana As Integer
@@ -395,6 +397,7 @@ System.Text.Encoding.GetEncoding("UTF-8")
 
         Dim s As String = sr.ReadToEnd()
         sr.Close()
+        response.Close()
     End Sub
 
     Public Sub livepic(ByVal lv As String, ByVal cookies As CookieContainer)
@@ -523,6 +526,8 @@ ehun:
         Dim req As HttpWebRequest = WebRequest.Create("http://www.nicovideo.jp/mylist_add/video/" & sm)
         req.CookieContainer = cookies
 
+        ' An unreachable host or an error answer lands in the Catch below too.
+        Try
         Dim res As HttpWebResponse = req.GetResponse()
 
 
@@ -534,9 +539,9 @@ ehun:
 
         Dim strline As String = sr.ReadToEnd()
         sr.Close()
+        res.Close()
 
         Dim id As String
-        Try
             ' InStr gives 0 when "item_id" is absent, and Mid with start 0 throws, which lands in
             ' the Catch. For a window such as item_id" value="1234567">, the "+2" skips =" and
             ' cutting at ">" minus 2 drops the closing quote, leaving 1234567.
@@ -592,6 +597,7 @@ ehun:
 
         Dim ok As String = sr.ReadToEnd()
         sr.Close()
+        response.Close()
         ' Success is any occurrence of "ok" in the response body.
         If InStr(1, ok, "ok") >= 1 Then
             MessageBox.Show("マイリストに登録しました", "")
@@ -609,6 +615,8 @@ ehun:
         Dim req As HttpWebRequest = WebRequest.Create("http://nine.nicovideo.jp/mylist_add/video/" + sm)
         req.CookieContainer = cookies
 
+        ' An unreachable host or an error answer lands in the Catch below too.
+        Try
         Dim res As HttpWebResponse = req.GetResponse()
 
 
@@ -620,9 +628,9 @@ ehun:
 
         Dim strline As String = sr.ReadToEnd()
         sr.Close()
+        res.Close()
 
         Dim id As String
-        Try
             id = Mid(strline, InStr(1, strline, "item_id"), 30)
             id = Mid(id, InStr(1, id, "=") + 2, 15)
             id = Mid(id, 1, InStr(1, id, ">") - 2)
@@ -676,6 +684,7 @@ ehun:
 
         Dim ok As String = sr.ReadToEnd()
         sr.Close()
+        response.Close()
         If InStr(1, ok, "ok") >= 1 Then
             MessageBox.Show("マイリストに登録しました", "")
             Exit Sub

@@ -70,7 +70,8 @@ Partial Public Class Form1
                     iettaicome = String.Format(postdate, ThreadId, ticket, pasttime, postkey, cmd, userid, is_premium)
 
                     iettaicome = iettaicome & come
-                    iettaicome = iettaicome & "</chat>"
+                    ' The trailing space is the byte that the NUL terminator replaces.
+                    iettaicome = iettaicome & "</chat> "
                     Dim send_message As Byte() = System.Text.Encoding.UTF8.GetBytes(iettaicome)
                     send_message(send_message.Length - 1) = 0
                     networkStream.Write(send_message, 0, send_message.Length)
@@ -183,6 +184,7 @@ Partial Public Class Form1
         '内容をすべて読み取る
         Dim resHTML As String = objReader.ReadToEnd()
         objReader.Close()
+        res.Close()
 
         Dim doc As XmlDocument = New XmlDocument()
         doc.LoadXml(resHTML)

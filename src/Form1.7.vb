@@ -144,9 +144,9 @@ Partial Public Class Form1
 
                 StatusBar1.BringToFront()
                 If GroupBox1.Visible = True Then
-                    DataGridView1.Height = DataGridView1.Location.Y - GroupBox1.Location.Y - StatusBar1.Location.Y
+                    DataGridView1.Height = GroupBox1.Location.Y - DataGridView1.Location.Y
                 Else
-                    DataGridView1.Height = DataGridView1.Location.Y - StatusBar1.Location.Y
+                    DataGridView1.Height = StatusBar1.Location.Y - DataGridView1.Location.Y
                 End If
 
                 ' Invoked directly with no sender or event arguments.
@@ -174,9 +174,9 @@ Partial Public Class Form1
                     Form8.Activate()
                     StatusBar1.BringToFront()
                     If GroupBox1.Visible = True Then
-                        DataGridView1.Height = DataGridView1.Location.Y - GroupBox1.Location.Y - StatusBar1.Location.Y
+                        DataGridView1.Height = GroupBox1.Location.Y - DataGridView1.Location.Y
                     Else
-                        DataGridView1.Height = DataGridView1.Location.Y - StatusBar1.Location.Y
+                        DataGridView1.Height = StatusBar1.Location.Y - DataGridView1.Location.Y
                     End If
 
                     Button1_Click(Nothing, Nothing)
@@ -567,6 +567,8 @@ Partial Public Class Form1
             End If
 
             i1 = DataGridView1.Rows(i11).Cells(10).Value
+            ' A user with no saved colour has no "R,G,B" here and keeps the row's colour.
+            If InStr(1, i1, ",") = 0 Then Continue For
             I2 = Mid(i1, 1, InStr(1, i1, ",") - 1)
             i = Mid(i1, InStr(1, i1, ",") + 1, Len(i1))
             suziwiht = i
@@ -588,13 +590,17 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Also handles BackgroundWorker1.DoWork, so it runs with every sort-triggered pass. It renames
-    ''' the rows whose cell 6 equals givenameid, then clears both fields so later passes do not
-    ''' repeat the rename.
+    ''' Also handles BackgroundWorker1.DoWork, so it runs with every sort-triggered pass, moved to the
+    ''' UI thread as the recolouring is. It renames the rows whose cell 6 equals givenameid, then
+    ''' clears both fields so later passes do not repeat the rename.
     ''' </summary>
     Private Sub BackgroundWorker2_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Dim i As Integer
         Dim dupe As String
+        If InvokeRequired Then
+            Me.Invoke(New System.ComponentModel.DoWorkEventHandler(AddressOf BackgroundWorker2_DoWork), sender, e)
+            Exit Sub
+        End If
 
         With DataGridView1
             For i = 0 To DataGridView1.Rows.Count - 1

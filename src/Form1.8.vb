@@ -139,7 +139,7 @@ Partial Public Class Form1
             Exit Sub
         End If
         Dim newdbcon As New SQLiteConnection("Data Source=comedata.db")
-        Dim comm As SQLiteCommand = comentsql.CreateCommand()
+        Dim comm As SQLiteCommand = newdbcon.CreateCommand()
         newdbcon.Open()
         Dim sqtrans As SQLiteTransaction = newdbcon.BeginTransaction()
         Dim namae As String

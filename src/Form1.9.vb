@@ -67,6 +67,7 @@ Partial Public Class Form1
         Dim sr As StreamReader = New StreamReader(resStream, encoding)
         Dim msg As String = sr.ReadToEnd()
         sr.Close()
+        response.Close()
 
     End Sub
     Private Sub BSPCOME_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles BSPCOME.KeyDown

@@ -7,11 +7,11 @@ Public Class Form9_1
     End Sub
     ''' <summary>
     ''' A right-click on the title bar shows the form's own ContextMenuStrip at the cursor; every
-    ''' other message gets default handling.
+    ''' other message, and that one while the form has no menu, gets default handling.
     ''' </summary>
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
         '右クリックならば、m.Msgは164(=A4)、m.WParam.ToInt32()は2
-        If m.Msg = WM_NCRBUTTONDOWN And m.WParam.ToInt32() = HTCAPTION Then
+        If m.Msg = WM_NCRBUTTONDOWN And m.WParam.ToInt32() = HTCAPTION And Me.ContextMenuStrip IsNot Nothing Then
             Me.ContextMenuStrip.Show(Me, Me.PointToClient(Cursor.Position))
         Else
             MyBase.WndProc(m)

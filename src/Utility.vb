@@ -65,7 +65,8 @@ Class Utility
     Public Shared Function GetRssVideoInfo(ByVal url As String) As RssInfo()
         Dim xdoc As XmlDocument = Nothing
         Dim xml As String = GetResponseText(url, System.Text.Encoding.UTF8)
-        If Not (xml Is Nothing) Then
+        ' GetResponseText gives "" on failure; <> "" is False for "" and for Nothing alike.
+        If xml <> "" Then
             xdoc = New XmlDocument
             ' With no resolver, external DTDs and entities named in the feed are not fetched while
             ' loading.

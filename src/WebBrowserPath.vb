@@ -40,18 +40,18 @@ Public Class WebBrowserPath
 
             For Each ifo_d In dirinfo.GetDirectories()
                 ' Each child is checked for the file itself first, then its subtree if asked,
-                ' before moving to the next child. The first hit ends the search.
-                If File.Exists(ifo_d.Name + "\" + filename) Then 'ファイルが見つかった時
+                ' before moving to the next child. The first hit ends the search. The child's full
+                ' path is used, since a search below it moves the current directory.
+                If File.Exists(ifo_d.FullName + "\" + filename) Then 'ファイルが見つかった時
                     ' path is joined to the child name with no separator, so path must end in "\".
                     ' For example, "C:\A\" + "B" + "\x.exe".
                     rv = path + ifo_d.Name + "\" + filename 'フルパスを返す文字列へ代入
                     Exit For
                 Else 'ファイルが見つかっていないならば
                     If IsSearchSubdir Then 'サブディレクトリを調査する
-                        ' Only the child's bare name is passed, so entering it relies on the
-                        ' current directory being its parent. A deeper hit is returned as that
-                        ' level built it.
-                        Dim subVal As String = searchFile_(ifo_d.Name, filename, IsSearchSubdir)
+                        ' The child's full path, ending in "\", is passed, so the deeper level
+                        ' enters it wherever the current directory is and returns a full path.
+                        Dim subVal As String = searchFile_(ifo_d.FullName + "\", filename, IsSearchSubdir)
                         If subVal <> "" Then 'ファイルが見つかった時
                             rv = subVal 'フルパスを返す文字列へ代入
                             Exit For

@@ -123,19 +123,19 @@ Public Class Liveinfo
         ' A DateTime built this way has Kind Unspecified, so ToLocalTime treats it as UTC seconds
         ' since 1970. For example, 0 becomes 1970-01-01 00:00 UTC shown in local time.
         GMT = New DateTime(1970, 1, 1).AddSeconds(CDbl(unix)).ToLocalTime()
-        ' Date and time are joined with no separator, and both use the current culture's long
-        ' formats.
-        Dim local As Object = GMT.ToLongDateString & GMT.ToLongTimeString
+        ' Date and time are joined with a space, in the current culture's long formats, so that
+        ' the text converts back to a Date in that culture.
+        Dim local As Object = GMT.ToLongDateString & " " & GMT.ToLongTimeString
         Return local
     End Function
     Public Function gethartbeat(ByVal lv As String, ByVal cookie As CookieContainer)
         'Heartbeatを取得するページにアクセス
         Dim heartbeatUrl As String = String.Format("http://watch.live.nicovideo.jp/api/heartbeat?" & "v=" & "" & lv & "")
-        ' The request carries Module1.cookies, and with no Try here, network and XML errors reach
-        ' the caller.
+        ' The request carries the caller's cookies, and with no Try here, network and XML errors
+        ' reach the caller.
         Dim heartbeatRequest As HttpWebRequest = CType(WebRequest.Create(heartbeatUrl), HttpWebRequest)
         'cookieを設定
-        heartbeatRequest.CookieContainer = cookies
+        heartbeatRequest.CookieContainer = cookie
         'レスポンス取得
         Using heartbeatResponse As HttpWebResponse = CType(heartbeatRequest.GetResponse(), HttpWebResponse), _
               streamReader As New StreamReader(heartbeatResponse.GetResponseStream())
@@ -158,7 +158,7 @@ Public Class Liveinfo
             Dim heartbeatUrl As String = String.Format("http://watch.live.nicovideo.jp/api/heartbeat?" & "v=" & "" & lv & "")
             Dim heartbeatRequest As HttpWebRequest = CType(WebRequest.Create(heartbeatUrl), HttpWebRequest)
             'cookieを設定
-            heartbeatRequest.CookieContainer = cookies
+            heartbeatRequest.CookieContainer = cookie
             'レスポンス取得
             Using heartbeatResponse As HttpWebResponse = CType(heartbeatRequest.GetResponse(), HttpWebResponse), _
                   streamReader As New StreamReader(heartbeatResponse.GetResponseStream())
@@ -291,10 +291,12 @@ Module Module1
         '時間サーバーとの接続
         Dim epHost As New System.Net.IPEndPoint(ipAddr, 123)
         '受信用バッファー設定
-        Dim skSend As New System.Net.Sockets.Socket( _
+        ' Using closes the socket when a call throws, and a reply that never comes ends the wait.
+        Using skSend As New System.Net.Sockets.Socket( _
               System.Net.Sockets.AddressFamily.InterNetwork, _
               System.Net.Sockets.SocketType.Dgram, _
               System.Net.Sockets.ProtocolType.Udp)
+        skSend.ReceiveTimeout = 5000
         skSend.Connect(epHost)
         '時間サーバーとの接続
         If skSend.Connected = False Then
@@ -305,6 +307,7 @@ Module Module1
         '受信
         skSend.Receive(iToStructNTP)
         skSend.Close()
+        End Using
         ' Bytes 40 to 43 are the big-endian whole seconds since 1900 in the transmit timestamp,
         ' and the fraction bytes are ignored. Decimal keeps values up to 2^32 - 1 from overflowing
         ' Integer.

@@ -77,13 +77,15 @@ Public Class コテハン管理
 
     Private Sub 色を変えるToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 色を変えるToolStripMenuItem.Click
         Dim ss As String
-        Dim row As Integer
+        Dim row As Integer = -1
         Dim aft, bef As Drawing.Color
         With DataGridView1
             Dim a As DataGridViewRow
             For Each a In DataGridView1.SelectedRows
                 row = a.Index
             Next
+            ' -1 means no row is selected, so nothing is recoloured.
+            If row = -1 Then Exit Sub
             Dim SHIRO As Color
             ' A row that was never coloured has Color.Empty, whose R, G and B are 0. Setting it to
             ' White makes the dialog start on white instead of black.
@@ -222,10 +224,12 @@ Public Class コテハン管理
     End Sub
 
     Private Sub 名前を変えるToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 名前を変えるToolStripMenuItem.Click
-        Dim row As Integer
+        Dim row As Integer = -1
         For Each a As DataGridViewRow In DataGridView1.SelectedRows
             row = a.Index
         Next
+        ' -1 means no row is selected, so nothing is renamed.
+        If row = -1 Then Exit Sub
         Form2.TextBox1.Text = DataGridView1.Rows(row).Cells(1).Value
         Form2.TextBox1.TabIndex = 0
         Form2.TextBox1.Focus()

@@ -148,9 +148,10 @@ Public Class oldlogform
         filename = "'" & Replace(CStr(DataGridView1.Rows(index).Cells(0).Value), "'", "''") & "'"
 
         Me.Text = DataGridView1.Rows(index).Cells(0).Value
-        ' While a load is running, a new double-click clears the grid and sets the title but
-        ' starts nothing.
+        ' While a load is running, a new double-click clears the grid, sets the title and stops
+        ' that load, but starts nothing.
         If BackgroundWorker1.IsBusy = True Then
+            BackgroundWorker1.CancelAsync()
             Exit Sub
         End If
         Me.Text = filename
@@ -189,6 +190,8 @@ Public Class oldlogform
                 colorselect = rdr.GetString(0)
             End While
         Catch
+            ' The reader is closed here too, or cmd could run no later lookup.
+            rdr?.Close()
             Exit Function
         End Try
         rdr.Close()
@@ -207,6 +210,7 @@ Public Class oldlogform
                 coteselect = rdr.GetString(0)
             End While
         Catch ex As Exception
+            rdr?.Close()
             Exit Function
         End Try
         rdr.Close()
@@ -261,8 +265,8 @@ Public Class oldlogform
             '選択したテーブルから全カラムを抽出  
             comecmd.CommandText = String.Format("select * from " & filename)
 
-            Dim rdr As SQLiteDataReader
-            rdr = comecmd.ExecuteReader()
+            ' Using closes the reader on every way out, so the next load can use comecmd.
+            Using rdr As SQLiteDataReader = comecmd.ExecuteReader()
             Dim ComeController As Integer = 1
             While rdr.Read()
 
@@ -310,7 +314,7 @@ Public Class oldlogform
                 End If
 
                 ' レスを追加して順番に表示
-                If Me.Visible = False Then
+                If Me.Visible = False Or BackgroundWorker1.CancellationPending Then
 
                     Exit Sub
                 End If
@@ -322,6 +326,7 @@ Public Class oldlogform
 
             End While
             rdr.Close()
+            End Using
 
             ' 読込終了
         Catch ex As Exception

@@ -74,8 +74,8 @@ Public Class webb
 
     Private Sub WebBrowser1_StatusTextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles WebBrowser1.StatusTextChanged
         ' Each status change overwrites the address box with the current page URL, replacing any
-        ' text not yet sent.
-        TextBox1.Text = Me.WebBrowser1.Document.Url.ToString
+        ' text not yet sent. Before the first document exists there is no URL to show.
+        If WebBrowser1.Document IsNot Nothing Then TextBox1.Text = Me.WebBrowser1.Document.Url.ToString
         StatusBar1.Text = WebBrowser1.StatusText
     End Sub
 

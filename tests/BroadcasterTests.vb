@@ -148,6 +148,14 @@ Public Class BroadcasterTests
             services.Broadcast.Command("/id 2001 /vote start 質問 はい いいえ")
             app.OpenMenu(app.RowOf("/vote start 質問 はい いいえ"))
             Assert.Equal("2:いいえ", app.Ui(Function() app.Form.BToolStripMenuItem.Text))
+
+            ' A quoted poll with one option shows no choices; one with six shows the first four.
+            services.Broadcast.Command("/id 2001 /vote start ""一択"" ""はい""")
+            app.OpenMenu(app.RowOf("/vote start ""一択"" ""はい"""))
+            Assert.False(app.Ui(Function() app.Form.AToolStripMenuItem.Available))
+            services.Broadcast.Command("/id 2001 /vote start ""六択"" ""1"" ""2"" ""3"" ""4"" ""5"" ""6""")
+            app.OpenMenu(app.RowOf("/vote start ""六択"" ""1"" ""2"" ""3"" ""4"" ""5"" ""6"""))
+            Assert.Equal("4:4", app.Ui(Function() app.Form.DToolStripMenuItem.Text))
         End Using
     End Sub
 

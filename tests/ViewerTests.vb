@@ -144,7 +144,45 @@ Public Class ViewerTests
             app.Answer("とりあえずマイリスト登録確認", DialogResult.Yes)
             app.Answer("", DialogResult.OK)
             Assert.Single(services.Broadcast.mylist)
+
+            ' With the first mylist host unreachable, the second one adds the video.
+            Net.WebRequest.DefaultWebProxy = New FirstMylistHostDown(services.Broadcast.HttpPort)
+            services.Broadcast.Command("/id 2001 /play sm10")
+            app.OpenMenu(app.RowOf("/play sm10"))
+            app.Later(Sub() app.Form.とりあえずマイリストToolStripMenuItem.PerformClick())
+            app.Answer("とりあえずマイリスト登録確認", DialogResult.Yes)
+            app.Answer("", DialogResult.OK)
+            Assert.Equal(2, services.Broadcast.mylist.Count)
         End Using
+    End Sub
+
+    ''' <summary>Sends the requests for nine.nicovideo.jp to a closed port, the rest to the service.</summary>
+    Private Class FirstMylistHostDown
+        Implements Net.IWebProxy
+        Private ReadOnly port As Integer
+        Public Sub New(port As Integer)
+            Me.port = port
+        End Sub
+        Public Property Credentials As Net.ICredentials Implements Net.IWebProxy.Credentials
+        Public Function GetProxy(destination As Uri) As Uri Implements Net.IWebProxy.GetProxy
+            Return New Uri("http://127.0.0.1:" & If(destination.Host = "nine.nicovideo.jp", 1, port))
+        End Function
+        Public Function IsBypassed(host As Uri) As Boolean Implements Net.IWebProxy.IsBypassed
+            Return False
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub TheServicesTimesAreReadInTheUsersCulture()
+        Globalization.CultureInfo.DefaultThreadCurrentCulture = New Globalization.CultureInfo("en-US")
+        Try
+            Using services As New Services(), app As New App()
+                app.Connect("lv1000001")
+                app.WaitFor(Function() app.Form.Label4.Text.StartsWith("残り時間:0:2"))
+            End Using
+        Finally
+            Globalization.CultureInfo.DefaultThreadCurrentCulture = Nothing
+        End Try
     End Sub
 
     <Fact>
@@ -200,6 +238,12 @@ Public Class ViewerTests
                    End Sub)
             Assert.Equal(1, app.Ui(Function() names.DataGridView1.RowCount))
             Assert.Equal(1L, App.Query("test.db", "SELECT count(*) FROM kote"))
+
+            ' After a right click on a header no row is selected: renaming names no one.
+            app.Ui(Sub() names.DataGridView1.ClearSelection())
+            app.Later(Sub() names.名前を変えるToolStripMenuItem.PerformClick())
+            Threading.Thread.Sleep(1000)
+            Assert.False(app.Ui(Function() Application.OpenForms.OfType(Of WindowsApplication1.Form2)().Any(Function(f) f.Visible)))
         End Using
     End Sub
 

@@ -165,9 +165,10 @@ Public Class Service
             Else
                 comments.Add(chat)
             End If
+            ' Sent under the same lock as a new subscriber takes the past comments, so none gets it twice.
+            If comments(no - 1) IsNot Nothing Then Send(subscribers, chat)
         End SyncLock
         Console.WriteLine("comment " & no & " " & userId & " [" & mail & "] " & text)
-        If comments(no - 1) IsNot Nothing Then Send(subscribers, chat)
         Return no
     End Function
 
@@ -258,15 +259,11 @@ Public Class Service
                 Dim count As Integer
                 SyncLock gate
                     count = comments.Count
-                    Write(s, "<thread resultcode=""0"" thread=""" & ThreadId & """" & If(count > 0, " last_res=""" & count & """", "") &
-                        " ticket=""0x" & Hex(LiveNumber) & """ revision=""1"" server_time=""" & Unix(Date.UtcNow) & """/>")
-                End SyncLock
-                Thread.Sleep(100)
-                SyncLock gate
-                    ' The last res_from comments up to last_res, then any that came since.
-                    For Each c As String In comments.Skip(Math.Max(0, count - from)).Where(Function(x) x IsNot Nothing)
-                        Write(s, c)
-                    Next
+                    ' The reply and the last res_from comments go out in one write, as the real server's
+                    ' often arrive in one read.
+                    Write(s, String.Join(vbNullChar, {"<thread resultcode=""0"" thread=""" & ThreadId & """" & If(count > 0, " last_res=""" & count & """", "") &
+                        " ticket=""0x" & Hex(LiveNumber) & """ revision=""1"" server_time=""" & Unix(Date.UtcNow) & """/>"}.Concat(
+                        comments.Skip(Math.Max(0, count - from)).Where(Function(x) x IsNot Nothing))))
                     If ended Then
                         client.Close()
                         Return
@@ -278,12 +275,12 @@ Public Class Service
                 Dim key As String = Attribute(message, "postkey")
                 Dim status As Integer = 0
                 Dim no As Integer = 0
-                If Attribute(message, "thread") <> ThreadId Or Attribute(message, "ticket") <> "0x" & Hex(LiveNumber) Then
+                If Attribute(message, "thread") <> ThreadId Or Attribute(message, "ticket") <> "0x" & Hex(LiveNumber) Or Not message.EndsWith("</chat>") Then
                     status = 1
                 ElseIf Not postkeys.Contains(userId & ":" & key) Then
                     status = 4
                 Else
-                    Dim text As String = HttpUtility.HtmlDecode(RegularExpressions.Regex.Match(message, ">(.*)</chat>?$", RegularExpressions.RegexOptions.Singleline).Groups(1).Value)
+                    Dim text As String = HttpUtility.HtmlDecode(RegularExpressions.Regex.Match(message, ">(.*)</chat>$", RegularExpressions.RegexOptions.Singleline).Groups(1).Value)
                     Dim mail As String = Attribute(message, "mail")
                     Dim shown As String = If((" " & mail & " ").Contains(" 184 "), "a" & Hex(userId.GetHashCode()), userId)
                     no = AddComment(shown, mail, text, CInt(Val(Attribute(message, "premium"))))
