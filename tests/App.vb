@@ -163,6 +163,9 @@ Public Class App
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If Form.IsHandleCreated Then Ui(Sub() Form.Close())
+        ' A program thread still running once its main form has closed (seen after the mylist test's
+        ' message boxes) would take the next test's window events from Mono's shared X connection.
+        If Not uiThread.Join(5000) Then uiThread.Abort()
         uiThread.Join(20000)
     End Sub
 End Class
