@@ -197,27 +197,22 @@ Partial Public Class Form1
 
             ElseIf InStr(1, msg, "/press", vbTextCompare) = 1 Or InStr(1, msg, "/disc", vbTextCompare) = 1 Then
                 If CheckBox12.Checked = False Then
-                    forboumsg = msg
                     thread.Start(msg)
 
                 End If
             ElseIf prepre = 3 And CheckBox14.Checked = False Then
-                forboumsg = msg
                 thread.Start(msg)
             ElseIf (prepre <> 3 And InStr(1, msg, "/press", vbTextCompare) <> 1) Or (InStr(1, msg, "/disc", vbTextCompare) <> 1 And CheckBox12.Checked = True) Then
-                forboumsg = msg
                 thread.Start(msg)
             End If
         End If
     End Sub
-    Private forboumsg As String
     ''' <summary>
-    ''' Speech errors are ignored, and the field is cleared after each message.
+    ''' Speech errors are ignored.
     ''' </summary>
     Private Sub bouyomi2(ByVal msg As Object)
         Try
             bou.Mozi("", msg)
-            forboumsg = ""
         Catch ex As Exception
 
         End Try
