@@ -24,7 +24,7 @@ Partial Public Class Form1
     Friend WithEvents 貼り付けて接続ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents コピーToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents IDコピーToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents URLコぷーToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents URLでコピーToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents 貼り付けToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents 切り取りToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents すべて選択ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

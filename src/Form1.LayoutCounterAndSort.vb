@@ -46,7 +46,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub URLコぷーToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles URLコぷーToolStripMenuItem.Click
+    Private Sub URLでコピーToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles URLでコピーToolStripMenuItem.Click
         Dim lvMatch As Match = Regex.Match(TextBox1.Text, "\b(?<lv>lv[0-9]+)\b")
         If lvMatch.Success = True Then
             Try

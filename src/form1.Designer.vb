@@ -16,7 +16,7 @@ Partial Class Form1
         Me.貼り付けて接続ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.コピーToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.IDコピーToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.URLコぷーToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.URLでコピーToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.貼り付けToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.切り取りToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.すべて選択ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
@@ -212,7 +212,7 @@ Partial Class Form1
         '
         'ContextMenuStrip2
         '
-        Me.ContextMenuStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.貼り付けて接続ToolStripMenuItem, Me.コピーToolStripMenuItem, Me.IDコピーToolStripMenuItem, Me.URLコぷーToolStripMenuItem, Me.貼り付けToolStripMenuItem, Me.切り取りToolStripMenuItem, Me.すべて選択ToolStripMenuItem})
+        Me.ContextMenuStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.貼り付けて接続ToolStripMenuItem, Me.コピーToolStripMenuItem, Me.IDコピーToolStripMenuItem, Me.URLでコピーToolStripMenuItem, Me.貼り付けToolStripMenuItem, Me.切り取りToolStripMenuItem, Me.すべて選択ToolStripMenuItem})
         Me.ContextMenuStrip2.Name = "ContextMenuStrip2"
         Me.ContextMenuStrip2.Size = New System.Drawing.Size(146, 158)
         '
@@ -234,11 +234,11 @@ Partial Class Form1
         Me.IDコピーToolStripMenuItem.Size = New System.Drawing.Size(145, 22)
         Me.IDコピーToolStripMenuItem.Text = "IDコピー"
         '
-        'URLコぷーToolStripMenuItem
+        'URLでコピーToolStripMenuItem
         '
-        Me.URLコぷーToolStripMenuItem.Name = "URLコぷーToolStripMenuItem"
-        Me.URLコぷーToolStripMenuItem.Size = New System.Drawing.Size(145, 22)
-        Me.URLコぷーToolStripMenuItem.Text = "URLでコピー"
+        Me.URLでコピーToolStripMenuItem.Name = "URLでコピーToolStripMenuItem"
+        Me.URLでコピーToolStripMenuItem.Size = New System.Drawing.Size(145, 22)
+        Me.URLでコピーToolStripMenuItem.Text = "URLでコピー"
         '
         '貼り付けToolStripMenuItem
         '

@@ -197,7 +197,7 @@ Public Class ViewerTests
                        app.Form.貼り付けて接続ToolStripMenuItem.PerformClick()
                    End Sub)
             app.WaitFor(Function() app.Form.Label16.Text = "放送名：テスト放送")
-            app.Ui(Sub() app.Form.URLコぷーToolStripMenuItem.PerformClick())
+            app.Ui(Sub() app.Form.URLでコピーToolStripMenuItem.PerformClick())
             Assert.Equal("http://live.nicovideo.jp/watch/lv1000001", app.Ui(Function() Clipboard.GetText()))
             app.Ui(Sub() app.Form.切り取りToolStripMenuItem.PerformClick())
             Assert.Equal("", app.Ui(Function() app.Form.TextBox1.Text))
