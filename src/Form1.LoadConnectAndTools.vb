@@ -306,7 +306,7 @@ Partial Public Class Form1
     ''' Every second on a pool thread: moves nowtime on, and hands the broadcaster's remaining
     ''' time to nusiyou on the form's thread.
     ''' </summary>
-    Private Sub a(ByVal state As Object)
+    Private Sub nowtimetick(ByVal state As Object)
         nowtime = nowtime.AddSeconds(1)
         If nusi = False Or IsHandleCreated = False Then Exit Sub
         Try
@@ -316,7 +316,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub b(ByVal res)
+    Private Sub statusview(ByVal res)
         StatusBar1.Text = res
     End Sub
 

@@ -24,13 +24,13 @@ Partial Public Class Form1
     ''' The timer starts as soon as the form is constructed: a first runs after 500 ms and then
     ''' every 1000 ms, on a thread-pool thread rather than the UI thread.
     ''' </summary>
-    Dim tmr As New System.Threading.Timer(New System.Threading.TimerCallback(AddressOf a), Nothing, 500, 1000)
+    Dim tmr As New System.Threading.Timer(New System.Threading.TimerCallback(AddressOf nowtimetick), Nothing, 500, 1000)
     Dim nusijikan As nusitime = AddressOf nusiyou '//非同期の設定
     Dim scroll2 As scroll1 = AddressOf scroll3
     Dim popup As dougasyutoku2 = AddressOf hyouji
     Public activev As ativeview = AddressOf activecountview
     Public comeh As come = AddressOf adddatagrid
-    Dim cometest2 As cometest = AddressOf b
+    Dim cometest2 As cometest = AddressOf statusview
     Dim comes2 As comes = AddressOf comentINSERT
     Dim arthread As New System.Threading.Thread(AddressOf saba) '//放送アクティブ時判定スレッド
     Dim ht As New Hashtable
