@@ -74,9 +74,9 @@ Partial Public Class Form1
         If BSPCOME.Text = "" Then
 
         Else
-            ' KeyValue 13 is Enter. It sends only when the box is not empty, by running the send
+            ' It sends on Enter only when the box is not empty, by running the send
             ' button handler with no sender or arguments.
-            If e.KeyValue = 13 Then
+            If e.KeyValue = Keys.Enter Then
                 Button21_Click(Nothing, Nothing)
 
             End If

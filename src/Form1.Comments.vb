@@ -31,9 +31,7 @@ Partial Public Class Form1
     ''' the new one is added, then the count is redone.
     ''' </summary>
     Private Sub activecountview(ByVal cometime As Object, ByVal ippanid As Object)
-        Dim asd As String
         With Form7.DataGridView1
-            asd = 0
             For i As Integer = 0 To Form7.DataGridView1.RowCount - 1
                 If .Rows(i).Cells(0).Value = ippanid Then
                     .Rows.RemoveAt(i)

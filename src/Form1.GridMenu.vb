@@ -43,30 +43,30 @@ Partial Public Class Form1
                 ElseIf co(3) = "" Then
                     AToolStripMenuItem.Visible = True
                     BToolStripMenuItem.Visible = True
-                    AToolStripMenuItem.Text = "1:" + Left2(co(1).ToString, 8)
-                    BToolStripMenuItem.Text = "2:" + Left2(co(2).ToString, 8)
+                    AToolStripMenuItem.Text = "1:" + Left2(co(1), 8)
+                    BToolStripMenuItem.Text = "2:" + Left2(co(2), 8)
                 ElseIf co(4) = "" Then
                     AToolStripMenuItem.Visible = True
                     BToolStripMenuItem.Visible = True
                     CToolStripMenuItem.Visible = True
-                    AToolStripMenuItem.Text = "1:" + Left2(co(1).ToString, 8)
-                    BToolStripMenuItem.Text = "2:" + Left2(co(2).ToString, 8)
-                    CToolStripMenuItem.Text = "3:" + Left2(co(3).ToString, 8)
+                    AToolStripMenuItem.Text = "1:" + Left2(co(1), 8)
+                    BToolStripMenuItem.Text = "2:" + Left2(co(2), 8)
+                    CToolStripMenuItem.Text = "3:" + Left2(co(3), 8)
                 ElseIf co(4) <> "" Then
                     AToolStripMenuItem.Visible = True
                     BToolStripMenuItem.Visible = True
                     CToolStripMenuItem.Visible = True
                     DToolStripMenuItem.Visible = True
-                    AToolStripMenuItem.Text = "1:" + Left2(co(1).ToString, 8)
-                    BToolStripMenuItem.Text = "2:" + Left2(co(2).ToString, 8)
-                    CToolStripMenuItem.Text = "3:" + Left2(co(3).ToString, 8)
-                    DToolStripMenuItem.Text = "4:" + Left2(co(4).ToString, 8)
+                    AToolStripMenuItem.Text = "1:" + Left2(co(1), 8)
+                    BToolStripMenuItem.Text = "2:" + Left2(co(2), 8)
+                    CToolStripMenuItem.Text = "3:" + Left2(co(3), 8)
+                    DToolStripMenuItem.Text = "4:" + Left2(co(4), 8)
                 End If
             Else
                 ' Without a leading quote, options are split on single spaces, so an option cannot
                 ' contain a space.
                 caaa = Replace(caaa, """", "")
-                Dim str As String() = CStr(caaa).Split(New Char() {" "c})
+                Dim str As String() = caaa.Split(New Char() {" "c})
                 ' str(0) is the question, so Count is the number of options plus one. Count 2 (one
                 ' option) and any count outside 2 to 5 show no choices.
                 Select Case str.Count
@@ -74,24 +74,24 @@ Partial Public Class Form1
                     Case 3
                         AToolStripMenuItem.Visible = True
                         BToolStripMenuItem.Visible = True
-                        AToolStripMenuItem.Text = "1:" + Left2(str(1).ToString, 8)
-                        BToolStripMenuItem.Text = "2:" + Left2(str(2).ToString, 8)
+                        AToolStripMenuItem.Text = "1:" + Left2(str(1), 8)
+                        BToolStripMenuItem.Text = "2:" + Left2(str(2), 8)
                     Case 4
                         AToolStripMenuItem.Visible = True
                         BToolStripMenuItem.Visible = True
                         CToolStripMenuItem.Visible = True
-                        AToolStripMenuItem.Text = "1:" + Left2(str(1).ToString, 8)
-                        BToolStripMenuItem.Text = "2:" + Left2(str(2).ToString, 8)
-                        CToolStripMenuItem.Text = "3:" + Left2(str(3).ToString, 8)
+                        AToolStripMenuItem.Text = "1:" + Left2(str(1), 8)
+                        BToolStripMenuItem.Text = "2:" + Left2(str(2), 8)
+                        CToolStripMenuItem.Text = "3:" + Left2(str(3), 8)
                     Case 5
                         AToolStripMenuItem.Visible = True
                         BToolStripMenuItem.Visible = True
                         CToolStripMenuItem.Visible = True
                         DToolStripMenuItem.Visible = True
-                        AToolStripMenuItem.Text = "1:" + Left2(str(1).ToString, 8)
-                        BToolStripMenuItem.Text = "2:" + Left2(str(2).ToString, 8)
-                        CToolStripMenuItem.Text = "3:" + Left2(str(3).ToString, 8)
-                        DToolStripMenuItem.Text = "4:" + Left2(str(4).ToString, 8)
+                        AToolStripMenuItem.Text = "1:" + Left2(str(1), 8)
+                        BToolStripMenuItem.Text = "2:" + Left2(str(2), 8)
+                        CToolStripMenuItem.Text = "3:" + Left2(str(3), 8)
+                        DToolStripMenuItem.Text = "4:" + Left2(str(4), 8)
                 End Select
             End If
         Else
@@ -132,7 +132,6 @@ Partial Public Class Form1
 
     'コテをつけるーーーーーーーーーーーーーーーーーーーーーーーーーーーーーーーーー
     Private Sub 色をつけるToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 色をつけるToolStripMenuItem.Click
-        Dim DGV As DataGridView = DataGridView1
         Dim index As Integer
         ' The last selected row wins. With nothing selected, index stays 0 and row 0 is used.
         For Each item As DataGridViewRow In DataGridView1.SelectedRows
@@ -157,10 +156,10 @@ Partial Public Class Form1
             newColor = cd.Color
 
             DataGridView1.Rows(index).DefaultCellStyle.BackColor = newColor
-            Dim vv As String = DGV.Rows(index).Cells(6).Value
+            Dim vv As String = DataGridView1.Rows(index).Cells(6).Value
             ' Stored as decimal "R,G,B", so orange becomes "255,165,0". Alpha is dropped.
             colorstring = newColor.R.ToString & "," & newColor.G.ToString & "," & newColor.B.ToString
-            colorinsert(vv, DGV.Rows(index).Cells(5).Value, colorstring)
+            colorinsert(vv, DataGridView1.Rows(index).Cells(5).Value, colorstring)
 
             ' DoWork is called directly with no arguments, so the id, color and string are handed
             ' over through these fields and must be set before the call.
@@ -173,7 +172,6 @@ Partial Public Class Form1
             ' Cancel restores the color read above, which is White if the row had none.
             DataGridView1.Rows(index).DefaultCellStyle.BackColor = setColor
         End If
-        DGV = Nothing
         DataGridView1.CurrentCell = Nothing
     End Sub
 

@@ -97,7 +97,7 @@ Partial Public Class Form8
     Private Sub TextBox4_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox4.KeyPress
         ' Swallowing Enter and Esc stops the single-line box from beeping. Posting happens in
         ' KeyDown.
-        If e.KeyChar = Chr(13) OrElse e.KeyChar = Chr(27) Then e.Handled = True
+        If e.KeyChar = ControlChars.Cr OrElse e.KeyChar = Chr(27) Then e.Handled = True
     End Sub
     Private Sub TextBox4_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox4.KeyDown
         If TextBox4.Text = "" Then
