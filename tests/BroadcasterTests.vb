@@ -1,6 +1,6 @@
 Imports System.Windows.Forms
 
-''' <summary>Jobs 3 and 10: posting comments and the broadcaster's tools.</summary>
+''' <summary>Posting comments and the broadcaster's tools.</summary>
 Public Class BroadcasterTests
     Private Shared Sub Post(app As App, command As String, text As String)
         app.Ui(Sub()

@@ -1,6 +1,6 @@
 Imports System.Windows.Forms
 
-''' <summary>Jobs 2 and 4 to 8: connect, the grid's menu, TextBox1's menu, names, the log, reading aloud.</summary>
+''' <summary>Connecting, the grid's menu, TextBox1's menu, names, the log, reading aloud.</summary>
 Public Class ViewerTests
     <Fact>
     Public Sub ConnectShowsTheBroadcastWithSavedNamesAndColoursUntilItEnds()

@@ -1,6 +1,6 @@
 Imports System.Windows.Forms
 
-''' <summary>Jobs 9 and 11: the alert, windows and modes.</summary>
+''' <summary>The alert, windows and modes.</summary>
 Public Class WindowTests
     <Fact>
     Public Sub AnAlertForTheWatchedCommunityOrUserConnectsToItsBroadcast()
