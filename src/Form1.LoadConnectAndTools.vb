@@ -53,6 +53,8 @@ Partial Public Class Form1
         Label18.Text = "vol=" & TrackBar1.Value
         If File.Exists(My.Application.Info.DirectoryPath & "\config.sav") Then
             configload()
+        Else
+            DataGridView1.Sort(DataGridView1.Columns(0), System.ComponentModel.ListSortDirection.Ascending)
         End If
         AxWindowsMediaPlayer1.settings.volume = TrackBar1.Value
     End Sub

@@ -29,10 +29,7 @@ Public Class ViewerTests
 
     <Fact>
     Public Sub TheGridFollowsNewCommentsUntilTheUserScrollsUp()
-        ' The grid follows only when sorted by number, as the saved settings sort it from the second start.
-        Using first As New App()
-        End Using
-        Using services As New Services(), app As New App(App.SavedConfig())
+        Using services As New Services(), app As New App()
             app.Connect("lv1000001")
             Dim grid As DataGridView = app.Form.DataGridView1
             Dim top = Function()
